@@ -98,8 +98,8 @@ Partial Public Class Admin
         Me.dgPublicHolidays = New System.Windows.Forms.DataGrid
         Me.tabPenaltyPeriod = New System.Windows.Forms.TabPage
         Me.GroupBox7 = New System.Windows.Forms.GroupBox
-        Me.cboNewRosterType = New TalneVel.REComboBox
-        Me.cboNewDayofWeek = New TalneVel.REComboBox
+        Me.cboNewRosterType = New TalneVel.SRComboBox
+        Me.cboNewDayofWeek = New TalneVel.SRComboBox
         Me.Label30 = New System.Windows.Forms.Label
         Me.Label28 = New System.Windows.Forms.Label
         Me.Label23 = New System.Windows.Forms.Label
@@ -1111,7 +1111,7 @@ Partial Public Class Admin
         '
         Me.cboNewRosterType.BackColor = System.Drawing.Color.White
         Me.cboNewRosterType.Data = Nothing
-        Me.cboNewRosterType.DataType = TalneVel.REComboBox.DataTypes.Text
+        Me.cboNewRosterType.DataType = TalneVel.SRComboBox.DataTypes.Text
         Me.cboNewRosterType.DefaultIsNull = True
         Me.cboNewRosterType.Dirty = False
         Me.cboNewRosterType.FieldName = ""
@@ -1125,7 +1125,7 @@ Partial Public Class Admin
         '
         Me.cboNewDayofWeek.BackColor = System.Drawing.Color.White
         Me.cboNewDayofWeek.Data = Nothing
-        Me.cboNewDayofWeek.DataType = TalneVel.REComboBox.DataTypes.Text
+        Me.cboNewDayofWeek.DataType = TalneVel.SRComboBox.DataTypes.Text
         Me.cboNewDayofWeek.DefaultIsNull = True
         Me.cboNewDayofWeek.Dirty = False
         Me.cboNewDayofWeek.FieldName = ""

@@ -103,6 +103,140 @@ Partial Public Class Admin
     End Sub
 
     ''' <summary>
+    ''' Builds the groups grid for the roster type held in intCurrentRosterTypeID, captioned with
+    ''' its name.
+    ''' </summary>
+    Private Sub subFillEmploymentGroupsdg()
+
+        Dim tsYear As DataGridTableStyle = New DataGridTableStyle
+        Dim tcbEmploymentGroup As DataGridTextBoxColumn = New DataGridTextBoxColumn
+
+        Try
+            dvEmploymentGroups.RowFilter = "RosterTypeID = " & CStr(intCurrentRosterTypeID)
+            With dgEmploymentGroups
+                .DataSource = dvEmploymentGroups
+                .BackgroundColor = Color.BlanchedAlmond
+                .BackColor = Color.White
+                .CaptionBackColor = constRERed
+                .CaptionForeColor = Color.White
+                .GridLineColor = constREOrange
+                .HeaderBackColor = constREOrange
+                .HeaderForeColor = Color.Black
+                .AlternatingBackColor = Color.Bisque
+                .CaptionText = strCurrentRosterType
+                .TableStyles.Clear()
+            End With
+            With tsYear
+                .MappingName = dvEmploymentGroups.Table.TableName
+                .BackColor = Color.White
+                .ForeColor = Color.Black
+                .GridLineColor = constREOrange
+                .HeaderBackColor = constREOrange
+                .HeaderForeColor = Color.Black
+                .AlternatingBackColor = Color.Bisque
+                .RowHeaderWidth = 10
+            End With
+            With tcbEmploymentGroup
+                .MappingName = "EmploymentGroup"
+                .HeaderText = "Employment Group"
+                .Width = 180
+                .Alignment = HorizontalAlignment.Left
+            End With
+            tsYear.GridColumnStyles.AddRange(New DataGridColumnStyle() {tcbEmploymentGroup})
+
+            dgEmploymentGroups.TableStyles.Add(tsYear)
+
+        Catch excError As Exception
+            MessageBox.Show("A System Exception has occurred in routine - subFillEmploymentGroupsdg: " & excError.Message, "Error Detected", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    ''' Builds the penalty periods grid: name, day, start and end times, rate and roster type.
+    ''' </summary>
+    Private Sub subFillPenaltyPeriodsdg()
+
+        Dim tsYear As DataGridTableStyle = New DataGridTableStyle
+        Dim tcbName As DataGridTextBoxColumn = New DataGridTextBoxColumn
+        Dim tcbDay As DataGridTextBoxColumn = New DataGridTextBoxColumn
+        Dim tcbStart As DataGridTextBoxColumn = New DataGridTextBoxColumn
+        Dim tcbEnd As DataGridTextBoxColumn = New DataGridTextBoxColumn
+        Dim tcbRate As DataGridTextBoxColumn = New DataGridTextBoxColumn
+        Dim tcbRosterType As DataGridTextBoxColumn = New DataGridTextBoxColumn
+
+        Try
+            With dgPenaltyPeriods
+                .DataSource = dvPenaltyPeriods
+                .BackgroundColor = Color.BlanchedAlmond
+                .BackColor = Color.White
+                .CaptionBackColor = constRERed
+                .CaptionForeColor = Color.White
+                .GridLineColor = constREOrange
+                .HeaderBackColor = constREOrange
+                .HeaderForeColor = Color.Black
+                .AlternatingBackColor = Color.Bisque
+                .CaptionText = "Penalty Periods"
+                .TableStyles.Clear()
+            End With
+            With tsYear
+                .MappingName = dvPenaltyPeriods.Table.TableName
+                .BackColor = Color.White
+                .ForeColor = Color.Black
+                .GridLineColor = constREOrange
+                .HeaderBackColor = constREOrange
+                .HeaderForeColor = Color.Black
+                .AlternatingBackColor = Color.Bisque
+                .RowHeaderWidth = 10
+            End With
+            With tcbName
+                .MappingName = "PenaltyPeriodName"
+                .HeaderText = "Penalty Period"
+                .Width = 120
+                .Alignment = HorizontalAlignment.Left
+            End With
+            With tcbDay
+                .MappingName = "DayofWeek"
+                .HeaderText = "Day"
+                .Width = 40
+                .Alignment = HorizontalAlignment.Center
+            End With
+            With tcbStart
+                .MappingName = "PenaltyPeriodStart"
+                .HeaderText = "Start"
+                .Width = 50
+                .Alignment = HorizontalAlignment.Center
+                .Format = "HH:mm"
+            End With
+            With tcbEnd
+                .MappingName = "PenaltyPeriodEnd"
+                .HeaderText = "End"
+                .Width = 50
+                .Alignment = HorizontalAlignment.Center
+                .Format = "HH:mm"
+            End With
+            With tcbRate
+                .MappingName = "PenaltyPeriodRate"
+                .HeaderText = "Rate"
+                .Width = 50
+                .Alignment = HorizontalAlignment.Right
+            End With
+            With tcbRosterType
+                .MappingName = "RosterTypeID"
+                .HeaderText = "Roster Type"
+                .Width = 70
+                .Alignment = HorizontalAlignment.Center
+            End With
+            tsYear.GridColumnStyles.AddRange(New DataGridColumnStyle() {tcbName, tcbDay, tcbStart, tcbEnd, tcbRate, tcbRosterType})
+
+            dgPenaltyPeriods.TableStyles.Add(tsYear)
+        Catch excError As Exception
+            MessageBox.Show("A System Exception has occurred in routine - subFillPenaltyPeriodsdg: " & excError.Message, "Error Detected", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+
+    End Sub
+
+    ''' <summary>
     ''' Builds the shift hours grid. It clears its table style first, so it can be called more than
     ''' once.
     ''' </summary>

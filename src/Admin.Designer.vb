@@ -30,8 +30,8 @@ Partial Class Admin
   Friend WithEvents radMono As System.Windows.Forms.RadioButton
   Friend WithEvents radColour As System.Windows.Forms.RadioButton
   Friend WithEvents btnUpdate As System.Windows.Forms.Button
-  Friend WithEvents cboNewDayofWeek As TalneVel.REComboBox
-  Friend WithEvents cboNewRosterType As TalneVel.REComboBox
+  Friend WithEvents cboNewDayofWeek As TalneVel.SRComboBox
+  Friend WithEvents cboNewRosterType As TalneVel.SRComboBox
   Friend WithEvents Label38 As System.Windows.Forms.Label
   Friend WithEvents Label39 As System.Windows.Forms.Label
   Friend WithEvents Label40 As System.Windows.Forms.Label

@@ -11,10 +11,10 @@ Partial Public Class EmployeeDetail
 #Region " Global Declarations "
 
     Private oledbCMD As OleDbCommand
-    Private oledbDA As OleDbDataAdapter
+    Private oledbDA As New OleDbDataAdapter
     Private ds As DataSet
     Private intID As Integer
-    Dim dsEmploymentCategoryRates As DataSet
+    Dim dsEmploymentCategoryRates As New DataSet
 
 #Region " Windows Controls "
 
@@ -57,14 +57,55 @@ Partial Public Class EmployeeDetail
     Friend WithEvents txtThursday As System.Windows.Forms.TextBox
     Friend WithEvents txtFriday As System.Windows.Forms.TextBox
     Friend WithEvents txtSaturday As System.Windows.Forms.TextBox
-    Friend WithEvents cboEmploymentCategory As REComboBox
-    Friend WithEvents cboShiftHours As REComboBox
+    Friend WithEvents cboEmploymentCategory As SRComboBox
+    Friend WithEvents cboShiftHours As SRComboBox
     Friend WithEvents chkCurrentEmployee As System.Windows.Forms.CheckBox
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents grpEmploymentStatus As System.Windows.Forms.GroupBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents btnEmployeeLeave As System.Windows.Forms.Button
+    Friend WithEvents btnCancel As System.Windows.Forms.Button
+    Friend WithEvents btnClose As System.Windows.Forms.Button
+    Friend WithEvents btnAddtoRoster As System.Windows.Forms.Button
 #End Region
 
 #End Region
 
 #Region " Constructor "
+
+    Public Sub New()
+        MyBase.New()
+
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+    End Sub
 
     ''' <summary>
     ''' Chains to the parameterless constructor, then keeps the identifier that subGetMainData uses

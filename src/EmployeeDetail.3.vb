@@ -11,6 +11,7 @@ Partial Public Class EmployeeDetail
     ''' </summary>
     Private blnAddNew As Boolean
     Private strIDName As String
+    Private strTableName As String
     Private blnIsDirty As Boolean
     Private blnIsLoading As Boolean
     '********End of Form Variables for display*******

@@ -39,7 +39,7 @@ Partial Public Class EmployeeDetail
         Me.Label15 = New System.Windows.Forms.Label
         Me.txtDateofBirth = New System.Windows.Forms.TextBox
         Me.GroupBox2 = New System.Windows.Forms.GroupBox
-        Me.cboShiftHours = New TalneVel.REComboBox
+        Me.cboShiftHours = New TalneVel.SRComboBox
         Me.Label17 = New System.Windows.Forms.Label
         Me.Label14 = New System.Windows.Forms.Label
         Me.grpEmploymentStatus = New System.Windows.Forms.GroupBox
@@ -47,7 +47,7 @@ Partial Public Class EmployeeDetail
         Me.radUnloaded = New System.Windows.Forms.RadioButton
         Me.txtUniformAllowance = New System.Windows.Forms.TextBox
         Me.Label16 = New System.Windows.Forms.Label
-        Me.cboEmploymentCategory = New TalneVel.REComboBox
+        Me.cboEmploymentCategory = New TalneVel.SRComboBox
         Me.btnAdd = New System.Windows.Forms.Button
         Me.OleDbConnection1 = New System.Data.OleDb.OleDbConnection
         Me.btnClose = New System.Windows.Forms.Button
@@ -409,7 +409,7 @@ Partial Public Class EmployeeDetail
         '
         Me.cboShiftHours.BackColor = System.Drawing.Color.White
         Me.cboShiftHours.Data = Nothing
-        Me.cboShiftHours.DataType = TalneVel.REComboBox.DataTypes.Text
+        Me.cboShiftHours.DataType = TalneVel.SRComboBox.DataTypes.Text
         Me.cboShiftHours.DefaultIsNull = True
         Me.cboShiftHours.Dirty = False
         Me.cboShiftHours.FieldName = ""
@@ -489,7 +489,7 @@ Partial Public Class EmployeeDetail
         '
         Me.cboEmploymentCategory.BackColor = System.Drawing.Color.White
         Me.cboEmploymentCategory.Data = Nothing
-        Me.cboEmploymentCategory.DataType = TalneVel.REComboBox.DataTypes.Text
+        Me.cboEmploymentCategory.DataType = TalneVel.SRComboBox.DataTypes.Text
         Me.cboEmploymentCategory.DefaultIsNull = False
         Me.cboEmploymentCategory.Dirty = False
         Me.cboEmploymentCategory.FieldName = ""

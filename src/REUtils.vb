@@ -1561,4 +1561,23 @@ Module REUtils
 
     End Function
 
+    ' ************************************************************************************************************
+    '   Returns the RosterTypeID of a roster type's name, or 0 when there is none.
+    ' ************************************************************************************************************
+    Public Function fnGetRosterTypexID(ByVal strRosterType As String, ByVal oleDBConn As OleDbConnection) As Integer
+        Dim intRosterTypeID As Integer
+
+        Dim oledbCMD As New OleDbCommand("SELECT [RosterTypeID] FROM [tblRosterType] WHERE [RosterType] = ?", oleDBConn)
+        oledbCMD.Parameters.AddWithValue("@RosterType", strRosterType & "")
+        Dim oledbDR As OleDbDataReader = oledbCMD.ExecuteReader
+
+        If oledbDR.Read Then
+            intRosterTypeID = oledbDR.Item(0)
+        End If
+        oledbDR.Close()
+
+        Return intRosterTypeID
+
+    End Function
+
 End Module

@@ -106,15 +106,15 @@ Partial Public Class Roster
             Dim datStartDate As Date
             datStartDate = Me.fnGetStartWeekDate(intCurrentWeekNo)
             ' Day and month are not zero-padded. For example, 5 March shows as "5/3".
-            Me.lblday1Date.Text = Day(datStartDate) & "/" & Month(datStartDate)
+            Me.lblday1Date.Text = Microsoft.VisualBasic.DateAndTime.Day(datStartDate) & "/" & Month(datStartDate)
             ' Each day is offset from the start date, so a month rollover is handled. A start of
             ' 30/4 gives "1/5" here.
-            Me.lblDay2date.Text = Day(DateAdd(DateInterval.Day, 1, datStartDate)) & "/" & Month(DateAdd(DateInterval.Day, 1, datStartDate))
-            Me.lblday3Date.Text = Day(DateAdd(DateInterval.Day, 2, datStartDate)) & "/" & Month(DateAdd(DateInterval.Day, 2, datStartDate))
-            Me.lblDay4Date.Text = Day(DateAdd(DateInterval.Day, 3, datStartDate)) & "/" & Month(DateAdd(DateInterval.Day, 3, datStartDate))
-            Me.lblDay5Date.Text = Day(DateAdd(DateInterval.Day, 4, datStartDate)) & "/" & Month(DateAdd(DateInterval.Day, 4, datStartDate))
-            Me.lblDay6Date.Text = Day(DateAdd(DateInterval.Day, 5, datStartDate)) & "/" & Month(DateAdd(DateInterval.Day, 5, datStartDate))
-            Me.lblDay7Date.Text = Day(DateAdd(DateInterval.Day, 6, datStartDate)) & "/" & Month(DateAdd(DateInterval.Day, 6, datStartDate))
+            Me.lblDay2date.Text = Microsoft.VisualBasic.DateAndTime.Day(DateAdd(DateInterval.Day, 1, datStartDate)) & "/" & Month(DateAdd(DateInterval.Day, 1, datStartDate))
+            Me.lblday3Date.Text = Microsoft.VisualBasic.DateAndTime.Day(DateAdd(DateInterval.Day, 2, datStartDate)) & "/" & Month(DateAdd(DateInterval.Day, 2, datStartDate))
+            Me.lblDay4Date.Text = Microsoft.VisualBasic.DateAndTime.Day(DateAdd(DateInterval.Day, 3, datStartDate)) & "/" & Month(DateAdd(DateInterval.Day, 3, datStartDate))
+            Me.lblDay5Date.Text = Microsoft.VisualBasic.DateAndTime.Day(DateAdd(DateInterval.Day, 4, datStartDate)) & "/" & Month(DateAdd(DateInterval.Day, 4, datStartDate))
+            Me.lblDay6Date.Text = Microsoft.VisualBasic.DateAndTime.Day(DateAdd(DateInterval.Day, 5, datStartDate)) & "/" & Month(DateAdd(DateInterval.Day, 5, datStartDate))
+            Me.lblDay7Date.Text = Microsoft.VisualBasic.DateAndTime.Day(DateAdd(DateInterval.Day, 6, datStartDate)) & "/" & Month(DateAdd(DateInterval.Day, 6, datStartDate))
         Catch Exp As System.Exception
             MessageBox.Show("A System Exception has occurred in routine - subSetGridHeadings: " & Exp.Message, "Error Detected", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

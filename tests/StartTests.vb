@@ -1,0 +1,58 @@
+Public Class StartTests
+    Inherits FormTest
+
+    <Fact>
+    Public Sub EachMainMenuButtonOpensItsForm()
+        Dim menu As frmMainMenu = Open(New frmMainMenu)
+        Raise(menu, "btnSetup_Click")
+        Raise(menu, "btnEmployees_Click")
+        Assert.Equal(1, MainWindow.MdiChildren.OfType(Of Admin).Count())
+        Assert.Equal(1, MainWindow.MdiChildren.OfType(Of Search).Count())
+    End Sub
+
+    <Fact>
+    Public Sub AboutShowsTheNameAndVersion()
+        Dim main As New Parent
+        Raise(main, "MenuAbout_Click")
+        Dim about As TalneVelAbout = main.MdiChildren.OfType(Of TalneVelAbout).Single()
+        Assert.Equal("TalneVel", about.lblName.Text)
+        Assert.Equal("Version 1.0.0", about.lblVersion.Text)
+        main.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub AWrongActivationCodeIsRefused()
+        Dim activation As SerialNumber = Open(New SerialNumber)
+        activation.txtActivation.Text = "123ABC"
+        Raise(activation, "btnActivate_Click")
+        Assert.Equal({"The code you have entered is invalid."}, Messages)
+        Assert.False(activation.IsDisposed)
+    End Sub
+
+    <Fact>
+    Public Sub KeysToggleAndCloseTheActiveChild()
+        Dim main As New Parent With {.WindowState = FormWindowState.Normal}
+        main.Show()
+        Dim first As New Form With {.MdiParent = main}
+        first.Show()
+        Dim second As New Form With {.MdiParent = main, .ControlBox = False}
+        second.Show()
+        second.Activate()
+
+        main.HandleKeyPress(New KeyEventArgs(Keys.F6))
+        Assert.Equal(FormWindowState.Maximized, second.WindowState)
+        main.HandleKeyPress(New KeyEventArgs(Keys.F6))
+        Assert.Equal(FormWindowState.Normal, second.WindowState)
+
+        main.HandleKeyPress(New KeyEventArgs(Keys.Control Or Keys.W))
+        main.HandleKeyPress(New KeyEventArgs(Keys.F12))
+        Assert.False(second.IsDisposed)
+        main.HandleKeyPress(New KeyEventArgs(Keys.Escape))
+        Assert.True(second.IsDisposed)
+
+        first.Activate()
+        main.HandleKeyPress(New KeyEventArgs(Keys.F12))
+        Assert.True(first.IsDisposed)
+        main.Dispose()
+    End Sub
+End Class
