@@ -82,7 +82,7 @@ Public MustInherit Class FormTest
 
     ''' <summary>Runs SQL on the test database, to set up rows and to read what a job wrote.</summary>
     Protected Shared Function Query(ByVal sql As String) As DataTable
-        Using connection As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "TalneVel-tests.db"))
+        Using connection As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "TalneVel-tests.db") & ";Journal Mode=WAL")
             connection.Open()
             Dim table As New DataTable
             Using command As New Mono.Data.Sqlite.SqliteCommand(sql, connection)
