@@ -502,7 +502,7 @@ Module REUtils
 
 
                                 ' start falls within PP
-                                dclTotalCost = fnCalcCost2(dtMainStart, _
+                                dclTotalCost = dclTotalCost + fnCalcCost2(dtMainStart, _
                                                         CDate(dsPenaltyPeriodData.Tables(0).Rows(i)(1)), _
                                                         dsPenaltyPeriodData.Tables(0).Rows(i)(2) _
                                                         * dsEmployeeData.Tables(0).Rows(0)(1))
@@ -703,7 +703,7 @@ Module REUtils
 
                                 ' start falls within PP
 
-                                dclBreakCost = fnCalcCost2(dtMainStart, _
+                                dclBreakCost = dclBreakCost + fnCalcCost2(dtMainStart, _
                                                         CDate(dsPenaltyPeriodData.Tables(0).Rows(i)(1)), _
                                                         dsPenaltyPeriodData.Tables(0).Rows(i)(2) _
                                                         * dsEmployeeData.Tables(0).Rows(0)(1))

@@ -342,6 +342,7 @@ Public Class Reports
             rptWeeklyCostAnalysis = New rptWeeklyCostAnalysis
             rptWeeklyCostAnalysis = New rptWeeklyCostAnalysis
 
+            rptWeeklyCostAnalysis.SetDataSource(dsRosters)
             crvReport.ReportSource = rptWeeklyCostAnalysis
 
             If blnPrinttoPrinter Then
@@ -360,7 +361,7 @@ Public Class Reports
         Dim dsRosters, dsWeeks As New DataSet
 
         Try
-            If cboWeekNo.SelectedValue = Nothing Then
+            If cboWeekNo.SelectedValue Is Nothing Then
                 MessageBox.Show("No Data Found", "Error Detected", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             End If
@@ -445,12 +446,10 @@ Public Class Reports
             ' Rebuilds tblRosters and tblRosterTotals for every week of the chosen accrual month.
             subGenMonthlyCostAnalysis()
 
-            ' This query reads tblEmployeePenaltyTotals, which subGenMonthlyCostAnalysis does not
-            ' write. The table holds whatever the last penalty-cost run left there, and its row
-            ' count decides the no-data exit.
-            strSQL = "SELECT tblEmployee.Name, tblEmployeePenaltyTotals.PenaltyRate, tblEmployeePenaltyTotals.PenaltyTotal, tblEmployee.HourlyRate, " & _
-                     "[penaltyrate]*[penaltytotal]*[hourlyrate] AS Total FROM tblEmployee INNER JOIN tblEmployeePenaltyTotals ON tblEmployee.EmployeeID = tblEmployeePenaltyTotals.EmployeeID " & _
-                     "ORDER BY tblEmployee.Name, tblEmployeePenaltyTotals.PenaltyRate "
+            ' Reads the tblRosterTotals rows just rebuilt, one per roster type per week of the month.
+            strSQL = "SELECT tblRosterTotals.*, tblWeekNo.WeekStartDate, tblWeekNo.AccrualMonthDesc, tblRosterType.RosterType, tblWorkplace.Name AS Workplace " & _
+                     "FROM tblWorkplace, (tblRosterTotals INNER JOIN tblWeekNo ON tblRosterTotals.WeekNo = tblWeekNo.WeekNo) INNER JOIN tblRosterType ON tblRosterTotals.RosterTypeID = tblRosterType.RosterTypeID " & _
+                     "ORDER BY tblRosterTotals.WeekNo, tblRosterType.RosterType "
 
             oledbCMD.Parameters.Clear()
             oledbCMD.CommandType = CommandType.Text
@@ -469,6 +468,7 @@ Public Class Reports
             rptMonthlyCostAnalysis = New rptMonthlyCostAnalysis
             rptMonthlyCostAnalysis = New rptMonthlyCostAnalysis
 
+            rptMonthlyCostAnalysis.SetDataSource(dsRosters)
             crvReport.ReportSource = rptMonthlyCostAnalysis
 
             If blnPrinttoPrinter Then
@@ -497,7 +497,7 @@ Public Class Reports
 
         Try
 
-            If cboWeekNo.SelectedValue = Nothing Then
+            If cboWeekNo.SelectedValue Is Nothing Then
                 MessageBox.Show("No Data Found", "Error Detected", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             End If
@@ -727,9 +727,6 @@ Public Class Reports
                     ' ** Employee has changed, insert employee roster in table and reset totals
                     dblRosterTotalTime = Roster.fnMinutesToHours(dayTotalMins)
 
-                    dlUniformAllowance = dsRoster.Tables(0).Rows(0).Item(8)
-                    dlHourlyRate = dsRoster.Tables(0).Rows(0).Item(9)
-
                     ' The outgoing employee's totals are still in dayTotalMins and
                     ' dlTotalWeeklyCost here. They are reset only after the INSERT.
                     intSuperWarn = REUtils.fnGetSuperWarningLevel(intEmployeeID, dayTotalMins, dlTotalWeeklyCost, Me.OleDbConnection1)
@@ -779,6 +776,8 @@ Public Class Reports
                     intRosterTypeID = dsRoster.Tables(0).Rows(iCount).Item(1)
                     intEmployeeID = dsRoster.Tables(0).Rows(iCount).Item(2)
                     strEmployeeName = dsRoster.Tables(0).Rows(iCount).Item(7)
+                    dlUniformAllowance = dsRoster.Tables(0).Rows(iCount).Item(8)
+                    dlHourlyRate = dsRoster.Tables(0).Rows(iCount).Item(9)
                     strRosterDate = Utils.fnMediumDate(dsRoster.Tables(0).Rows(0).Item(6))
 
                     ' Totals are reset after the new employee's keys are loaded and before the
@@ -1147,6 +1146,7 @@ Public Class Reports
                 'Subtracting 1 day from current date to handle different weekday numbering convention for overnight shift calculations
 
                 dtPPResults.Clear()
+                dtBreakHours.Clear()
                 oledbCMD = oledbDA.SelectCommand.Connection.CreateCommand
                 oledbCMD.CommandText = strSQL
                 oledbCMD.CommandType = CommandType.Text
@@ -1268,7 +1268,7 @@ Public Class Reports
 
             ' Every report, the monthly one included, stops here unless the week combo has a
             ' value.
-            If cboWeekNo.SelectedValue = Nothing Then
+            If cboWeekNo.SelectedValue Is Nothing Then
                 MessageBox.Show("No Data Found", "Error Detected", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             End If

@@ -1,0 +1,113 @@
+Imports System.IO
+
+''' <summary>
+''' The Reports form from the main menu, on rosters entered as the Roster form writes them: Ann
+''' (20.00 an hour, uniform 10.00, a half-hour break after 5 hours) works Tuesday 18:00-22:00
+''' inside the 18:00-23:00 penalty period at 1.5, Wednesday 09:00-13:00 on a public holiday at 2.5
+''' and Thursday 14:00-22:00 across that period with her break at 19:00; Bob (30.00, uniform 5.00,
+''' a break only after 7 hours) works Friday 09:00-15:00. Week 0 starts Monday 2 March 2026, week 1
+''' (Ann Monday 09:00-13:00) a week later, both in the accrual month March 2026; week 2, in April,
+''' has no rosters.
+''' </summary>
+Public Class ReportsTests
+    Inherits FormTest
+
+    Private Shared ReadOnly Printer As String = Path.Combine(Path.GetTempPath(), "TalneVel-printer.txt")
+
+    Private Shared Sub EnterRosters()
+        Query("UPDATE tblWorkplace SET PublicHolidayPenaltyRate = 2.5; INSERT INTO tblRosterType VALUES (1, 'Retail');" &
+              "INSERT INTO tblEmploymentGroup VALUES (1, 'Sales Floor', 1); INSERT INTO tblEmployeeCategory (EmploymentCategoryID, EmploymentGroupID) VALUES (1, 1);" &
+              "INSERT INTO tblShiftHours VALUES (8, 5, 0.5), (10, 7, 1); INSERT INTO tblPublicHoliday VALUES ('2026-03-04 00:00:00', 'Holiday');" &
+              "INSERT INTO tblEmployee (EmployeeID, Name, DateofBirth, AnniversaryDate, EligibleforBreak, EmploymentCategoryID, HourlyRate, ShiftHours, UniformAllowance, CurrentEmployee) VALUES " &
+              "(1, 'Ann', '1990-01-01 00:00:00', '2020-01-01 00:00:00', 1, 1, 20, 8, 10, 1), (2, 'Bob', '1990-01-01 00:00:00', '2020-01-01 00:00:00', 1, 1, 30, 10, 5, 1);" &
+              "INSERT INTO tblPenaltyPeriod (PenaltyPeriodStart, PenaltyPeriodEnd, PenaltyPeriodRate, RosterTypeID, DayofWeek) VALUES " &
+              "('1899-12-30 18:00:00', '1899-12-30 23:00:00', 1.5, 1, 2), ('1899-12-30 18:00:00', '1899-12-30 23:00:00', 1.5, 1, 4);" &
+              "INSERT INTO tblWeekNo VALUES (0, '2026-03-02 00:00:00', '202603', 'March 2026'), (1, '2026-03-09 00:00:00', '202603', 'March 2026'), (2, '2026-03-30 00:00:00', '202604', 'April 2026')")
+        Week(1, 0, 20, "", "18:00-22:00", "09:00-13:00", "14:00-22:00", "", "", "")
+        Week(2, 0, 30, "", "", "", "", "09:00-15:00", "", "")
+        Week(1, 1, 20, "09:00-13:00", "", "", "", "", "", "")
+        Week(2, 1, 30, "", "", "", "", "", "", "")
+    End Sub
+
+    ''' <summary>Seven tblRoster rows of an employee's week, a shift "hh:mm-hh:mm" or "" a day.</summary>
+    Private Shared Sub Week(ByVal employee As Integer, ByVal weekNo As Integer, ByVal rate As Integer, ByVal ParamArray shifts() As String)
+        For day As Integer = 0 To 6
+            Dim times() As String = (shifts(day) & "00:00-00:00").Substring(0, 11).Split("-"c)
+            Query(String.Format("INSERT INTO tblRoster (EmployeeID, WeekNo, WeekDaySequence, RosterDate, StartTime, FinishTime, HourlyRate) VALUES ({0}, {1}, {2}, '{3:yyyy-MM-dd} 00:00:00', '1899-12-30 {4}:00', '1899-12-30 {5}:00', {6})",
+                                employee, weekNo, day + 1, #3/2/2026#.AddDays(7 * weekNo + day), times(0), times(1), rate))
+        Next
+    End Sub
+
+    Private Function OpenReports() As Reports
+        EnterRosters()
+        File.Delete(Printer)
+        Raise(Open(New frmMainMenu), "btnReports_Click")
+        Return Child(Of Reports)()
+    End Function
+
+    ''' <summary>Picks a report in the tree and week 0, previews and prints; returns the rows shown, checking each was printed.</summary>
+    Private Function Run(Of T As CrystalDecisions.CrystalReports.Engine.ReportDocument)(ByVal form As Reports, ByVal report As Integer) As DataRow()
+        form.tvReports.SelectedNode = form.tvReports.Nodes(0).Nodes(report)
+        form.cboWeekNo.SelectedValue = 0L
+        Raise(form, "btnPrintPreview_Click")
+        Raise(form, "btnPrintReport_Click")
+        Dim shown() As DataRow = Assert.IsType(Of T)(form.crvReport.ReportSource).StandInData.Tables(0).Select()
+        Assert.All(shown, Sub(r) Assert.Contains(String.Join(vbTab, r.ItemArray), File.ReadAllText(Printer)))
+        Return shown
+    End Function
+
+    <Fact>
+    Public Sub OpeningListsTheReportsWeekEndingsAndMonths()
+        Dim form As Reports = OpenReports()
+        Assert.Equal({"Weekly Cost Analysis", "Monthly Cost Analysis", "Employee Penalty Cost"}, form.tvReports.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+        Assert.Equal({"Sun, 05 Apr 2026", "Sun, 15 Mar 2026", "Sun, 08 Mar 2026"}, form.cboWeekNo.Items.Cast(Of DataRowView).Select(Function(r) r("WeekStartDate")))
+        Assert.Equal({"April 2026", "March 2026"}, form.cboAccrualMonths.Items.Cast(Of DataRowView).Select(Function(r) r("AccrualMonthDesc")))
+    End Sub
+
+    <Fact>
+    Public Sub WeeklyCostAnalysisSavesTheEstimateAndTotalsEachDay()
+        Dim form As Reports = OpenReports()
+        form.tvReports.SelectedNode = form.tvReports.Nodes(0).Nodes(0)
+        form.txtWeeklySalesEstimate.Text = "$1,234.50"
+        Dim row As DataRow = Run(Of rptWeeklyCostAnalysis)(form, 0).Single()
+        Assert.Equal(1234.5D, REUtils.fnWeeklySalesEstimate(OpenConnection()))
+        Assert.Equal("Retail", row("RosterType"))
+        Assert.Equal({0D, 120D, 200D, 185D, 180D, 0D, 0D}, Enumerable.Range(1, 7).Select(Function(d) CDec(row("Day" & d & "TotalCost"))))
+        Assert.Equal({0L, 240L, 240L, 450L, 360L, 0L, 0L}, Enumerable.Range(1, 7).Select(Function(d) CLng(row("Day" & d & "TotalTime"))))
+        Assert.Equal(700D, row("TotalCost"))
+    End Sub
+
+    <Fact>
+    Public Sub EmployeePenaltyCostGivesMinutesAndCostAtEachRate()
+        Dim shown() As DataRow = Run(Of rptEmployeePenaltyCost)(OpenReports(), 2)
+        Assert.Equal({"Ann 1 4 80", "Ann 1.5 7.5 225", "Ann 2.5 4 200", "Bob 1 6 180"}, shown.Select(Function(r) String.Format("{0} {1:0.##} {2:0.##} {3:0.##}", r("Name"), r("PenaltyRate"), r("PenaltyTotal"), r("Total"))))
+    End Sub
+
+    <Fact>
+    Public Sub MonthlyCostAnalysisTotalsTheWeeksOfTheMonth()
+        Dim form As Reports = OpenReports()
+        form.cboAccrualMonths.SelectedValue = "202603"
+        Dim shown() As DataRow = Run(Of rptMonthlyCostAnalysis)(form, 1)
+        Assert.Equal({"0 700 37.681", "1 95 6.152"}, shown.Select(Function(r) r("WeekNo") & " " & CDec(r("TotalCost")) & " " & Math.Round(CDec(r("HolidayProvisionCost")), 3)))
+    End Sub
+
+    <Fact>
+    Public Sub NoReportOrAWeekWithoutRostersIsRefused()
+        Dim form As Reports = OpenReports()
+        Raise(form, "btnPrintPreview_Click")
+        Assert.True(Seen("Please select a report"))
+        form.tvReports.SelectedNode = form.tvReports.Nodes(0).Nodes(0)
+        form.cboWeekNo.SelectedValue = 2L
+        Raise(form, "btnPrintPreview_Click")
+        Assert.True(Seen("No data returned"))
+    End Sub
+
+    <Fact>
+    Public Sub ShiftsAndBreaksRunningToMidnightAddEveryPenaltyPeriod()
+        EnterRosters()
+        Query("INSERT INTO tblPenaltyPeriod (PenaltyPeriodStart, PenaltyPeriodEnd, PenaltyPeriodRate, RosterTypeID, DayofWeek) VALUES " &
+              "('1899-12-30 23:00:00', '1899-12-30 23:40:00', 1.5, 1, 6), ('1899-12-30 23:40:00', '1899-12-30 23:50:00', 2, 1, 6)")
+        Assert.Equal(366.67D, Math.Round(REUtils.fnCalcCost(1, 1, #6:00:00 AM#, #12:00:00 AM#, #3/7/2026#, 20, OpenConnection()), 2))
+        Assert.Equal(101.67D, Math.Round(REUtils.fnCalcCost(1, 1, #6:30:00 PM#, #11:45:00 PM#, #3/7/2026#, 20, OpenConnection()), 2))
+    End Sub
+End Class
