@@ -6,8 +6,10 @@ Public Class StartTests
         Dim menu As frmMainMenu = Open(New frmMainMenu)
         Raise(menu, "btnSetup_Click")
         Raise(menu, "btnEmployees_Click")
+        Raise(menu, "btnReports_Click")
         Assert.Equal(1, MainWindow.MdiChildren.OfType(Of Admin).Count())
         Assert.Equal(1, MainWindow.MdiChildren.OfType(Of Search).Count())
+        Assert.Equal(1, MainWindow.MdiChildren.OfType(Of Reports).Count())
     End Sub
 
     <Fact>
