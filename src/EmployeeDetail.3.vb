@@ -151,6 +151,7 @@ Partial Public Class EmployeeDetail
                 ' The form switches to update mode after a successful insert, and the button
                 ' caption follows.
                 blnAddNew = False
+                intID = intEmployeeDetailID
                 txtEmployeeID.Text = intEmployeeDetailID
                 btnAdd.Text = "&Update"
             End If

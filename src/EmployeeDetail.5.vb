@@ -465,6 +465,8 @@ Partial Public Class EmployeeDetail
 
         Catch exc As System.Exception
             MessageBox.Show("A System Exception has occurred in routine - btnAddtoRoster_Click: " & exc.Message, "Error Detected", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            If OleDbConnection1.State = ConnectionState.Open Then OleDbConnection1.Close()
         End Try
 
 

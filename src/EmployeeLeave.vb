@@ -23,16 +23,27 @@ Public Class EmployeeLeave
     End Sub
 
     Private Sub EmployeeLeave_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.Text = "Employee Leave - " & DBUtils.SLookupOleConn(OleDbConnection1, "[Name]", "[tblEmployee]", "[EmployeeID] = " & intEmployeeID)
-        subFillLeave()
+        Try
+            Dim oledbCMD As New OleDbCommand("SELECT [Name] FROM [tblEmployee] WHERE [EmployeeID] = ?", OleDbConnection1)
+            oledbCMD.Parameters.AddWithValue("@EmployeeID", intEmployeeID)
+            OleDbConnection1.Open()
+            Me.Text = "Employee Leave - " & oledbCMD.ExecuteScalar()
+            OleDbConnection1.Close()
+            subFillLeave()
+        Catch excError As Exception
+            If OleDbConnection1.State = ConnectionState.Open Then OleDbConnection1.Close()
+            MessageBox.Show("A System Exception has occurred in routine - EmployeeLeave_Load: " & excError.Message, "Error Detected", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
     End Sub
 
     ''' <summary>Refills the grid with the employee's leave periods, earliest first.</summary>
     Private Sub subFillLeave()
         Try
-            dsLeave = DBUtils.ReturnADatasetOLE(OleDbConnection1, _
-                "SELECT [AnnualLeaveID], [LeaveStartDate], [LeaveEndDate] FROM [tblEmployeeAnnualLeave] " & _
-                "WHERE [EmployeeID] = " & intEmployeeID & " ORDER BY [LeaveStartDate]")
+            Dim oledbDA As New OleDbDataAdapter("SELECT [AnnualLeaveID], [LeaveStartDate], [LeaveEndDate] FROM [tblEmployeeAnnualLeave] " & _
+                "WHERE [EmployeeID] = ? ORDER BY [LeaveStartDate]", OleDbConnection1)
+            oledbDA.SelectCommand.Parameters.AddWithValue("@EmployeeID", intEmployeeID)
+            dsLeave = New DataSet
+            oledbDA.Fill(dsLeave)
             dsLeave.Tables(0).DefaultView.AllowNew = False
             dgLeave.DataSource = dsLeave.Tables(0).DefaultView
             dgLeave.TableStyles.Clear()

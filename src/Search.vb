@@ -323,7 +323,7 @@ Public Class Search
 
                 txtName.Focus()
                 ' The text is reset after Focus.
-                txtName.Text = ""
+                txtName.Data = ""
             End If
         Catch ex As System.Exception
             MessageBox.Show("A System Exception has occurred in routine - radName_CheckedChanged: " & ex.Message, "Error Detected", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -335,7 +335,7 @@ Public Class Search
 
             ' See radName_CheckedChanged.
             If radRosterType.Checked Then
-                txtName.Text = ""
+                txtName.Data = ""
                 cboEmploymentGroup.Text = ""
 
                 txtName.Visible = False
@@ -356,7 +356,7 @@ Public Class Search
         Try
             ' See radName_CheckedChanged.
             If radEmploymentGroup.Checked Then
-                txtName.Text = ""
+                txtName.Data = ""
                 cboRosterType.Text = ""
 
                 txtName.Visible = False
@@ -376,7 +376,7 @@ Public Class Search
         Try
             ' See radName_CheckedChanged.
             If radEmploymentCategory.Checked Then
-                txtName.Text = ""
+                txtName.Data = ""
                 cboRosterType.Text = ""
 
                 txtName.Visible = False

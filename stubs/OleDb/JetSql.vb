@@ -1,8 +1,8 @@
 ' Part of the System.Data.OleDb stand-in (see OleDbConnection.vb): runs the program's Jet SQL
 ' on SQLite. Translate rewrites what SQLite reads otherwise (#date# literals, quoted
-' dd-MMM-yyyy dates, &, !, Mod, DELETE *, @@IDENTITY, / on whole numbers); the Jet functions
-' that SQLite lacks are added to each connection. Dates are kept as 'yyyy-MM-dd HH:mm:ss' text
-' and a time of day alone sits on Jet's zero date, 1899-12-30.
+' dd-MMM-yyyy dates, &, !, Mod, DELETE *, @@IDENTITY, / on whole numbers, an UPDATE's
+' table.column); the Jet functions that SQLite lacks are added to each connection. Dates are kept
+' as 'yyyy-MM-dd HH:mm:ss' text and a time of day alone sits on Jet's zero date, 1899-12-30.
 Imports System.Globalization
 Imports System.Text
 Imports System.Text.RegularExpressions
@@ -59,6 +59,8 @@ Namespace Global.System.Data.OleDb
         Friend Shared Function Translate(ByVal sql As String) As String
             Dim output As New StringBuilder
             Dim i As Integer = 0
+            ' Jet lets an UPDATE name its columns as table.column; SQLite takes them bare.
+            Dim updated As String = Regex.Match(sql, "^\s*UPDATE\s+\[?(\w+)", RegexOptions.IgnoreCase).Groups(1).Value
             While i < sql.Length
                 Dim c As Char = sql(i)
                 Select Case c
@@ -86,7 +88,7 @@ Namespace Global.System.Data.OleDb
                         i = j + 1
                     Case "["c
                         Dim j As Integer = sql.IndexOf("]"c, i)
-                        output.Append(sql, i, j - i + 1)
+                        If IsQualifier(sql, sql.Substring(i + 1, j - i - 1), j + 1, updated) Then j += 1 Else output.Append(sql, i, j - i + 1)
                         i = j + 1
                     Case "&"c
                         output.Append("||")
@@ -114,6 +116,8 @@ Namespace Global.System.Data.OleDb
                             Dim word As String = sql.Substring(i, j - i)
                             If String.Equals(word, "Mod", StringComparison.OrdinalIgnoreCase) Then
                                 output.Append("%")
+                            ElseIf IsQualifier(sql, word, j, updated) Then
+                                j += 1
                             Else
                                 output.Append(word)
                                 If String.Equals(word, "DELETE", StringComparison.OrdinalIgnoreCase) Then
@@ -129,6 +133,11 @@ Namespace Global.System.Data.OleDb
                 End Select
             End While
             Return output.ToString()
+        End Function
+
+        ''' <summary>Whether a name followed by a dot at position after is the updated table.</summary>
+        Private Shared Function IsQualifier(ByVal sql As String, ByVal name As String, ByVal after As Integer, ByVal updated As String) As Boolean
+            Return after < sql.Length AndAlso sql(after) = "."c AndAlso String.Equals(name, updated, StringComparison.OrdinalIgnoreCase)
         End Function
     End Class
 
