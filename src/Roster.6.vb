@@ -168,7 +168,7 @@ Partial Public Class Roster
 
                 End If
 
-                decCurrentHourlyRate = fnGetRosterHourlyRate(dsRoster.Tables(0).Rows(0)(3), intCurrentWeekNoCopy)
+                decCurrentHourlyRate = fnGetRosterHourlyRate(dsRoster.Tables(0).Rows(i)(3), intCurrentWeekNoCopy)
 
                 ' Add amount to totals fields as appropriate
                 dblTotals(0, 0) = dblTotals(0, 0) + fnCalcTime(dsRoster.Tables(0).Rows(i)(3), dsRoster.Tables(0).Rows(i)(5), dsRoster.Tables(0).Rows(i)(6))

@@ -11,7 +11,7 @@ Partial Public Class Roster
         Try
             ' dtWeeks and dtRosterTotals must be filled before this is called, because every
             ' binding here refers to them.
-            Me.cboWeekNo.DataBindings.Add("Text", dtWeeks, "WeekNo")
+            Me.cboWeekNo.DataBindings.Add("Text", dtWeeks, "WeekNo", False, DataSourceUpdateMode.Never)
 
             Dim bsTotalCost1 As New Binding("Text", dtRosterTotals, "Day1TotalCost")
             Dim bsTotalCost2 As New Binding("Text", dtRosterTotals, "Day2TotalCost")

@@ -282,7 +282,7 @@ Partial Public Class Roster
             Dim objTotalCost As New DataGridTextBoxColumn
             With objTotalCost
                 .MappingName = "TotalCost"
-                .HeaderText = "Costt"
+                .HeaderText = "Cost"
                 .Width = 60
                 .ReadOnly = True
                 ' "c" formats as currency using the current culture's symbol and decimal places.

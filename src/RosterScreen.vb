@@ -175,7 +175,7 @@ Partial Public Class Roster
                         If dtTempStartTime < TimeValue(dsPenaltyPeriods.Tables(0).Rows(intRow).Item(1)) Then
                             'cross midnight roster but dtStartTime < end of penalty period
                             If TimeValue(dtTempStartTime) >= TimeValue(dsPenaltyPeriods.Tables(0).Rows(intRow).Item(0)) Then
-                                decTotalHourlyRate = fnCalcCost2(dtTempStartTime, dsPenaltyPeriods.Tables(0).Rows(intRow).Item(1), dsPenaltyPeriods.Tables(0).Rows(intRow).Item(2) * dclHourlyRate)
+                                decTotalHourlyRate = decTotalHourlyRate + fnCalcCost2(dtTempStartTime, dsPenaltyPeriods.Tables(0).Rows(intRow).Item(1), dsPenaltyPeriods.Tables(0).Rows(intRow).Item(2) * dclHourlyRate)
                                 dtTempStartTime = dsPenaltyPeriods.Tables(0).Rows(intRow).Item(1)
                                 blnLoopDone = True
                             Else
@@ -302,7 +302,7 @@ Partial Public Class Roster
                         If TimeValue(dtTempStartTime) < TimeValue(dsPenaltyPeriods.Tables(0).Rows(intRow).Item(1)) Then
                             'cross midnight roster but dtStartTime < end of penalty period
                             If TimeValue(dtTempStartTime) >= TimeValue(dsPenaltyPeriods.Tables(0).Rows(intRow).Item(0)) Then
-                                decCostInPenaltyPeriod = fnCalcCost2(dtTempStartTime, dsPenaltyPeriods.Tables(0).Rows(intRow).Item(1), dsPenaltyPeriods.Tables(0).Rows(intRow).Item(2) * dclHourlyRate)
+                                decCostInPenaltyPeriod = decCostInPenaltyPeriod + fnCalcCost2(dtTempStartTime, dsPenaltyPeriods.Tables(0).Rows(intRow).Item(1), dsPenaltyPeriods.Tables(0).Rows(intRow).Item(2) * dclHourlyRate)
                                 dtTempStartTime = dsPenaltyPeriods.Tables(0).Rows(intRow).Item(1)
                                 blnLoopDone = True
                             Else

@@ -1,0 +1,280 @@
+Imports System.IO
+
+''' <summary>
+''' The Roster form as the main menu opens it: weeks, times, costs, super warnings, coverage and
+''' print. Ann (20/h) and Bob (30/h) are current Retail employees, free every day but Saturday, with
+''' a half-hour break after five hours; the roster commences on Monday 2 March 2026.
+''' </summary>
+Public Class RosterTests
+    Inherits FormTest
+
+    Public Sub New()
+        Query("UPDATE tblWorkplace SET RosterCommencementDate = '2026-03-02 00:00:00', WeekStartDay = 1, PublicHolidayPenaltyRate = 2.5, " &
+              "SuperAgeThreshold = 18, SuperWeeklyHoursThreshold = 30, SuperMonthlyWagesWarning = 400, SuperMonthlyWagesThreshold = 450, SuperRate = 10")
+        Query("INSERT INTO tblRosterType VALUES (1, 'Retail'); INSERT INTO tblRosterType VALUES (2, 'Warehouse');" &
+              "INSERT INTO tblEmploymentGroup VALUES (1, 'Sales', 1); INSERT INTO tblEmploymentGroup VALUES (2, 'Stores', 2);" &
+              "INSERT INTO tblEmployeeCategory (EmploymentCategoryID, EmploymentGroupID) VALUES (1, 1); INSERT INTO tblEmployeeCategory (EmploymentCategoryID, EmploymentGroupID) VALUES (2, 2);" &
+              "INSERT INTO tblShiftHours VALUES (8, 5, 0.5)")
+        For Each employee As String In {"1, 'Ann', 20, 1, 1", "2, 'Bob', 30, 1, 1", "3, 'Cat', 25, 2, 1", "4, 'Dan', 25, 1, 0"}
+            Query("INSERT INTO tblEmployee (EmployeeID, Name, HourlyRate, EmploymentCategoryID, CurrentEmployee, DateofBirth, AnniversaryDate, EligibleforBreak, ShiftHours, " &
+                  "SundayAvailable, SundayBeforeAfter, MondayAvailable, MondayBeforeAfter, TuesdayAvailable, TuesdayBeforeAfter, WednesdayAvailable, WednesdayBeforeAfter, " &
+                  "ThursdayAvailable, ThursdayBeforeAfter, FridayAvailable, FridayBeforeAfter, SaturdayBeforeAfter) VALUES (" & employee &
+                  ", '1990-01-01 00:00:00', '2020-01-01 00:00:00', 1, 8, 1, 'Before', 1, 'Before', 1, 'Before', 1, 'Before', 1, 'Before', 1, 'Before', 'Before')")
+        Next
+    End Sub
+
+    ''' <summary>Rows through the program's own connection: Query can't open the file while a form holds it.</summary>
+    Private Shared Function Read(ByVal sql As String) As DataTable
+        Dim connection As Object = OpenConnection()
+        Dim command As Object = connection.CreateCommand()
+        command.CommandText = sql
+        Dim table As New DataTable
+        table.Load(command.ExecuteReader())
+        connection.Close()
+        Return table
+    End Function
+
+    Private Function OpenRoster() As Roster
+        Raise(Open(New frmMainMenu), "btnRoster_Click")
+        Return Child(Of Roster)()
+    End Function
+
+    ''' <summary>Types a time into a cell as the grid commits it.</summary>
+    Private Shared Sub Enter(ByVal form As Roster, ByVal row As Integer, ByVal column As Integer, ByVal time As Date)
+        form.dgRosterType.CurrentCell = New DataGridCell(row, column)
+        form.dgRosterType(row, column) = time
+    End Sub
+
+    Private Shared Function Shown(ByVal form As Roster) As DataView
+        Return form.dgRosterType.DataSource
+    End Function
+
+    <Fact>
+    Public Sub OpeningWithoutACommencementDateRefuses()
+        Query("UPDATE tblWorkplace SET RosterCommencementDate = NULL")
+        Try
+            OpenRoster()
+        Catch ex As NullReferenceException
+            ' Mono's DataGrid.OnLeave fails on the empty grid as the main window activates the form.
+        End Try
+        Assert.True(Seen("The Commencement date has not been set. Cannot open Roster"))
+        Assert.Equal(0, Read("SELECT * FROM tblWeekNo").Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub OpeningMakesTheFirstWeekAndShowsIt()
+        Dim form As Roster = OpenRoster()
+        Assert.Equal(21, Read("SELECT * FROM tblRoster WHERE WeekNo = 1").Rows.Count)
+        Assert.Equal({"Ann", "Bob"}, Shown(form).Cast(Of DataRowView).Select(Function(r) CStr(r("EmployeeName"))))
+        Assert.Equal("Cost", form.dgRosterType.TableStyles(0).GridColumnStyles(17).HeaderText)
+        Assert.Equal({"2/3", "8/3", "March 2026", "0hr 00m", "$0.00"}, {form.lblday1Date.Text, form.lblDay7Date.Text, form.lblAccrualMonth.Text, form.lblTotalTime1.Text, form.lblTotalCost7.Text})
+        Assert.Equal("Retail", CType(form.dgWeeklyTotals.DataSource, DataView)(0)("RosterType"))
+        Assert.Empty(Messages)
+    End Sub
+
+    <Fact>
+    Public Sub TheWeekButtonsComboAndTreeChooseWhatTheGridShows()
+        Dim form As Roster = OpenRoster()
+        Raise(form, "btnNewRoster_Click")
+        Assert.Equal("9/3", form.lblday1Date.Text)
+        For Each move As String() In {({"btnLeftOne_Click", "2/3"}), ({"btnRightOne_Click", "9/3"}), ({"btnLeftMost_Click", "2/3"}), ({"btnRightMost_Click", "9/3"})}
+            Raise(form, move(0))
+            Assert.Equal(move(1), form.lblday1Date.Text)
+            Assert.Equal(move(1), CDate(Shown(form)(0)("WeekStartDate")).ToString("d/M"))
+        Next
+        ' Mono moves the week list before it raises SelectedIndexChanged, the reverse of .NET, so the
+        ' rebuild that the move starts is run again once the handler has taken the chosen week.
+        form.cboWeekNo.SelectedIndex = 1
+        Raise(form, "WeeksCurrencyManager_PositionChanged")
+        Assert.Equal("2/3", form.lblday1Date.Text)
+        form.tvRosterTypes.SelectedNode = form.tvRosterTypes.Nodes(0).Nodes(1)
+        Assert.Equal("Cat", Shown(form).Cast(Of DataRowView).Single()("EmployeeName"))
+    End Sub
+
+    <Fact>
+    Public Sub TimesAreTypedAsHoursAndMinutesAndBadOnesRefused()
+        Dim form As Roster = OpenRoster()
+        form.dgRosterType.CurrentCell = New DataGridCell(0, 2)
+        Dim box As DataGridTextBox = CType(form.dgRosterType.TableStyles(0).GridColumnStyles(2), DataGridTextBoxColumn).TextBox
+        Dim typed As New KeyPressEventArgs("4"c)
+        [Call](form, "TimeKeyPress", box, typed)
+        Assert.True(typed.Handled)
+        box.Text = "09"
+        box.SelectionStart = 2
+        [Call](form, "TimeTextChanged", box, EventArgs.Empty)
+        Assert.Equal("09:", box.Text)
+        Enter(form, 0, 3, #1:00:00 PM#)
+        Enter(form, 0, 2, #9:15:00 AM#)
+        Enter(form, 0, 2, #2:00:00 PM#)
+        Enter(form, 0, 12, #10:00:00 AM#)
+        Assert.Equal({"The Time must be entered as the hour or half hour", "The Start Time must be before the Finish Time", "Ann is not available "}, Messages)
+        Assert.Equal({0, 0}, {CDate(Shown(form)(0)("Day1StartTime")).Hour, CDate(Shown(form)(0)("Day6StartTime")).Hour})
+    End Sub
+
+    <Fact>
+    Public Sub AcceptedTimesCostTheRowTotalsAndSuperLevelAtEachEmployeesRate()
+        Dim form As Roster = OpenRoster()
+        For column As Integer = 2 To 8 Step 2
+            For row As Integer = 0 To 1
+                Enter(form, row, column, #9:00:00 AM#)
+                Enter(form, row, column + 1, #2:00:00 PM#)
+            Next
+        Next
+        ' Twenty hours: Ann's $400 reaches the super warning, Bob's $600 the threshold and 10% super.
+        Assert.Equal({"20hr 00m", "400", "20hr 00m", "660"}, {Shown(form)(0)("TotalTime"), CStr(Shown(form)(0)("TotalCost")), Shown(form)(1)("TotalTime"), CStr(Shown(form)(1)("TotalCost"))})
+        Assert.Equal({"10hr 00m", "$250.00"}, {form.lblTotalTime1.Text, form.lblTotalCost1.Text})
+        Assert.Equal(1060D, CType(form.dgWeeklyTotals.DataSource, DataView)(0)("WeeklyTotalCost"))
+        Dim ann As New DataGridEnableEventArgs(0, 0, True, 0, False, False, False), bob As New DataGridEnableEventArgs(1, 0, True, 0, False, False, False)
+        form.SetSuperValues(Nothing, ann)
+        form.SetSuperValues(Nothing, bob)
+        Assert.Equal({1, 2}, {ann.SuperWarningLevel, bob.SuperWarningLevel})
+    End Sub
+
+    <Fact>
+    Public Sub UnavailableLeaveAndHolidayCellsAreMarked()
+        Query("INSERT INTO tblEmployeeAnnualLeave (EmployeeID, LeaveStartDate, LeaveEndDate) VALUES (2, '2026-03-03 00:00:00', '2026-03-03 00:00:00');" &
+              "INSERT INTO tblPublicHoliday VALUES ('2026-03-04 00:00:00', 'Holiday')")
+        Dim form As Roster = OpenRoster()
+        Dim saturday As New DataGridEnableEventArgs(0, 11, True, 0, False, False, False)
+        Dim leave As New DataGridEnableEventArgs(1, 3, True, 0, False, False, False)
+        Dim holiday As New DataGridEnableEventArgs(1, 5, True, 0, False, False, False)
+        For Each cell As DataGridEnableEventArgs In {saturday, leave, holiday}
+            form.SetEnableValues(Nothing, cell)
+            form.PublicHoliday(Nothing, cell)
+        Next
+        Assert.Equal({False, False, False}, {saturday.EnableValue, saturday.EmployeeLeave, saturday.PublicHoliday})
+        Assert.Equal({True, True, False}, {leave.EnableValue, leave.EmployeeLeave, leave.PublicHoliday})
+        Assert.Equal({True, False, True}, {holiday.EnableValue, holiday.EmployeeLeave, holiday.PublicHoliday})
+    End Sub
+
+    <Fact>
+    Public Sub CloseSavesCancelAsksAndDiscardsRefreshReloads()
+        Dim form As Roster = OpenRoster()
+        Enter(form, 0, 2, #9:00:00 AM#)
+        Answer("No", "Yes")
+        Raise(form, "btnCancel_Click")
+        Assert.False(form.IsDisposed)
+        Raise(form, "btnCancel_Click")
+        Assert.True(form.IsDisposed)
+        Assert.Equal(0, Read("SELECT * FROM tblRoster WHERE StartTime <> '1899-12-30 00:00:00'").Rows.Count)
+        form = OpenRoster()
+        Enter(form, 0, 2, #9:00:00 AM#)
+        Raise(form, "btnClose_Click")
+        Assert.True(form.IsDisposed)
+        Assert.Equal(#9:00:00 AM#, TimeValue(Read("SELECT StartTime FROM tblRoster WHERE EmployeeID = 1 AND WeekDaySequence = 1").Rows(0)(0)))
+        form = OpenRoster()
+        Read("UPDATE tblRoster SET StartTime = '1899-12-30 10:00:00' WHERE EmployeeID = 1 AND WeekDaySequence = 1")
+        Raise(form, "btnRefresh_Click")
+        Assert.Equal(10, CDate(Shown(form)(0)("Day1StartTime")).Hour)
+    End Sub
+
+    <Fact>
+    Public Sub NewRosterAndFromLatestWeekAddTheNextWeek()
+        Dim form As Roster = OpenRoster()
+        Dim week As String = "SELECT Count(*), Min(RosterDate), Max(StartTime) FROM tblRoster WHERE WeekNo = "
+        Raise(form, "btnNewRoster_Click")
+        Assert.Equal({"21", "2026-03-09 00:00:00", "1899-12-30 00:00:00"}, Read(week & "2").Rows(0).ItemArray.Select(Function(v) CStr(v)))
+        Enter(form, 0, 2, #9:00:00 AM#)
+        Raise(form, "btnLeftOne_Click")
+        Raise(form, "btnRosterFromLastWeek_Click")
+        Assert.Equal({"21", "2026-03-16 00:00:00", "1899-12-30 09:00:00"}, Read(week & "3").Rows(0).ItemArray.Select(Function(v) CStr(v)))
+        Assert.Equal({"16/3", "9"}, {form.lblday1Date.Text, CStr(CDate(Shown(form)(0)("Day1StartTime")).Hour)})
+    End Sub
+
+    <Fact>
+    Public Sub ClickingADayNameShowsThatDaysCoverage()
+        Query("UPDATE tblWorkplace SET WeekStartDay = 0")
+        Dim form As Roster = OpenRoster()
+        Enter(form, 0, 2, #9:00:00 AM#)
+        Enter(form, 0, 3, #1:00:00 PM#)
+        Raise(form, "lblDay1_Click")
+        Dim coverage As RosterCoverage = Application.OpenForms.OfType(Of RosterCoverage).Single()
+        Assert.Equal("Roster Coverage for " & form.lblDay1.Text & " 02 Mar 2026", coverage.Text)
+        Dim slots As DataView = coverage.dgRosterCoverage.DataSource
+        Assert.Equal({"Ann", "Bob"}, slots.Cast(Of DataRowView).Select(Function(r) CStr(r("Name"))))
+        Assert.Equal({" ", "-", "-", " "}, {slots(0)("83"), slots(0)("90"), slots(0)("123"), slots(0)("130")})
+        Assert.Equal(" ", slots(1)("90"))
+        coverage.Close()
+    End Sub
+
+    <Fact>
+    Public Sub DoubleClickingARowOpensThatEmployee()
+        Dim form As Roster = OpenRoster()
+        form.dgRosterType.CurrentRowIndex = 1
+        Raise(form, "dgRosterType_DoubleClick")
+        Assert.Equal("Bob", Child(Of EmployeeDetail)().txtName.Text)
+    End Sub
+
+    <Fact>
+    Public Sub PrintSendsTheWeekToTheViewerAndPrinter()
+        Dim printer As String = Path.Combine(Path.GetTempPath(), "TalneVel-printer.txt")
+        File.Delete(printer)
+        Dim form As Roster = OpenRoster()
+        Enter(form, 1, 2, #9:00:00 AM#)
+        Raise(form, "btnPrintRoster_Click")
+        Assert.IsType(Of rptWeeklyRoster)(form.crvReport.ReportSource)
+        Dim printed As String = File.ReadAllText(printer)
+        Assert.Contains("rptWeeklyRoster", printed)
+        Assert.Contains("Retail" & vbTab & "Bob" & vbTab & "12/30/1899 9:00:00 AM", printed)
+    End Sub
+
+    <Fact>
+    Public Sub BreaksAreDeductedFromShiftsOverTheThreshold()
+        Dim form As Roster = OpenRoster()
+        Assert.Equal({330, 300}, {form.fnCalcTime(1, #9:00:00 AM#, #3:00:00 PM#), form.fnCalcTime(1, #9:00:00 AM#, #2:00:00 PM#)})
+        Assert.Equal({110D, 100D}, {form.fnCalcCost(1, 1, #9:00:00 AM#, #3:00:00 PM#, #3/2/2026#, 20), form.fnCalcCost(1, 1, #9:00:00 AM#, #2:00:00 PM#, #3/2/2026#, 20)})
+        Read("UPDATE tblEmployee SET EligibleforBreak = 0")
+        Assert.Equal({360D, 120D}, {CDec(form.fnCalcTime(1, #9:00:00 AM#, #3:00:00 PM#)), form.fnCalcCost(1, 1, #9:00:00 AM#, #3:00:00 PM#, #3/2/2026#, 20)})
+    End Sub
+
+    <Fact>
+    Public Sub ShiftsArePaidAtPenaltyAndHolidayRates()
+        ' DayofWeek is the weekday of the day before the shift: 1 for Monday 2 March 2026, 2 for Tuesday and so on.
+        Query("INSERT INTO tblPenaltyPeriod (RosterTypeID, DayofWeek, PenaltyPeriodStart, PenaltyPeriodEnd, PenaltyPeriodRate) VALUES " &
+              "(1, 1, '1899-12-30 20:00:00', '1899-12-30 22:00:00', 2), (1, 2, '1899-12-30 22:00:00', '1899-12-30 00:00:00', 2), " &
+              "(1, 3, '1899-12-30 18:00:00', '1899-12-30 20:00:00', 1.5), (1, 4, '1899-12-30 00:00:00', '1899-12-30 23:00:00', 3);" &
+              "INSERT INTO tblPublicHoliday VALUES ('2026-03-05 00:00:00', 'Holiday')")
+        Dim form As Roster = OpenRoster()
+        ' Monday to midnight: 17-20 base, 20-22 double, 22-24 base.
+        Assert.Equal(180D, form.fnCalcCost(1, 1, #5:00:00 PM#, #12:00:00 AM#, #3/2/2026#, 20))
+        ' Tuesday's period runs to midnight: 20-22 base, 22-23 double.
+        Assert.Equal(80D, form.fnCalcCost(1, 1, #8:00:00 PM#, #11:00:00 PM#, #3/3/2026#, 20))
+        ' Wednesday 14-22: 4h base, 2h at 1.5, 2h base, less the break at 19:00-19:30 at 1.5.
+        Assert.Equal(165D, form.fnCalcCost(1, 1, #2:00:00 PM#, #10:00:00 PM#, #3/4/2026#, 20))
+        ' Thursday is a public holiday: 2.5 times the rate, whatever its penalty periods.
+        Assert.Equal(200D, form.fnCalcCost(1, 1, #9:00:00 AM#, #1:00:00 PM#, #3/5/2026#, 20))
+    End Sub
+
+    <Fact>
+    Public Sub ABreakEndingAtMidnightDeductsEveryPeriodItSpans()
+        Query("INSERT INTO tblPenaltyPeriod (RosterTypeID, DayofWeek, PenaltyPeriodStart, PenaltyPeriodEnd, PenaltyPeriodRate) VALUES " &
+              "(1, 5, '1899-12-30 23:00:00', '1899-12-30 23:40:00', 2), (1, 5, '1899-12-30 23:40:00', '1899-12-30 23:50:00', 3)")
+        Dim form As Roster = OpenRoster()
+        ' 18:30-23:00 base 90, 23:00-23:40 double 26.67, 23:40-23:45 triple 5; less the break 23:30-24:00: 6.67 double and 10 triple.
+        Assert.Equal(105D, Math.Round(form.fnCalcCost(1, 1, #6:30:00 PM#, #11:45:00 PM#, #3/6/2026#, 20), 2))
+    End Sub
+
+    <Fact>
+    Public Sub SuperWarningLevelFollowsAgeHoursAndWages()
+        Query("UPDATE tblEmployee SET DateofBirth = '2012-01-01 00:00:00' WHERE EmployeeID = 3")
+        Dim form As Roster = OpenRoster()
+        Assert.Equal({0, 1, 2}, {399D, 400D, 450D}.Select(Function(cost) CInt([Call](form, "fnGetSuperWarningLevel", 1, 600, cost))))
+        Assert.Equal({0, 2}, {1800, 1830}.Select(Function(minutes) CInt([Call](form, "fnGetSuperWarningLevel", 3, minutes, 500D))))
+    End Sub
+
+    <Fact>
+    Public Sub RostersCarryHolidayProvisionAndSuperCost()
+        Dim form As Roster = OpenRoster()
+        Enter(form, 0, 2, #9:00:00 AM#)
+        Enter(form, 0, 3, #11:30:00 AM#)
+        For column As Integer = 2 To 8 Step 2
+            Enter(form, 1, column, #9:00:00 AM#)
+            Enter(form, 1, column + 1, #2:00:00 PM#)
+        Next
+        [Call](form, "subApplyChanges")
+        form.subBuildRosters(1, True)
+        Dim rosters As DataTable = Read("SELECT EmployeeName, TotalTime, TotalCost, SuperWarningLevel, SuperCost, HolidayProvisionCost FROM tblRosters WHERE EmployeeID < 3 ORDER BY EmployeeName")
+        Assert.Equal({"Ann 2hr 30m 50 0 0 3.845", "Bob 20hr 00m 660 2 60 46.14"},
+            rosters.Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray.Select(Function(v) CStr(v)))))
+    End Sub
+End Class
