@@ -17,7 +17,7 @@ Partial Public Class Roster
                 'Query table WEEKNO for weeks
                 If fnNoCommencementDate() = True Then
                     MessageBox.Show("The Commencement date has not been set. Cannot open Roster", "Open Roster", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                    ' Leaving here skips the grid handlers, and blnFormLoaded stays False.
+                    Me.Close()
                     Exit Sub
                 Else 'commencement date = true
                     Dim dtRosterCommencementDate As Date = fnGetRosterCommencementDate()

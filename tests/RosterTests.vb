@@ -52,12 +52,10 @@ Public Class RosterTests
     <Fact>
     Public Sub OpeningWithoutACommencementDateRefuses()
         Query("UPDATE tblWorkplace SET RosterCommencementDate = NULL")
-        Try
-            OpenRoster()
-        Catch ex As NullReferenceException
-            ' Mono's DataGrid.OnLeave fails on the empty grid as the main window activates the form.
-        End Try
+        Raise(Open(New frmMainMenu), "btnRoster_Click")
+        Application.DoEvents()
         Assert.True(Seen("The Commencement date has not been set. Cannot open Roster"))
+        Assert.Empty(MainWindow.MdiChildren.OfType(Of Roster))
         Assert.Equal(0, Read("SELECT * FROM tblWeekNo").Rows.Count)
     End Sub
 

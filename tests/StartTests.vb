@@ -3,12 +3,15 @@ Public Class StartTests
 
     <Fact>
     Public Sub EachMainMenuButtonOpensItsForm()
+        Query("UPDATE tblWorkplace SET RosterCommencementDate = '2026-03-02 00:00:00'")
         Dim menu As frmMainMenu = Open(New frmMainMenu)
         Raise(menu, "btnSetup_Click")
         Raise(menu, "btnEmployees_Click")
+        Raise(menu, "btnRoster_Click")
         Raise(menu, "btnReports_Click")
         Assert.Equal(1, MainWindow.MdiChildren.OfType(Of Admin).Count())
         Assert.Equal(1, MainWindow.MdiChildren.OfType(Of Search).Count())
+        Assert.Equal(1, MainWindow.MdiChildren.OfType(Of Roster).Count())
         Assert.Equal(1, MainWindow.MdiChildren.OfType(Of Reports).Count())
     End Sub
 
