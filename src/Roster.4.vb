@@ -16,8 +16,9 @@ Partial Public Class Roster
             If fnCheckforAnyWeeks() = False Then
                 'Query table WEEKNO for weeks
                 If fnNoCommencementDate() = True Then
+                    Me.Enabled = False
                     MessageBox.Show("The Commencement date has not been set. Cannot open Roster", "Open Roster", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                    Me.Close()
+                    Me.BeginInvoke(New MethodInvoker(AddressOf Me.Dispose))
                     Exit Sub
                 Else 'commencement date = true
                     Dim dtRosterCommencementDate As Date = fnGetRosterCommencementDate()

@@ -12,11 +12,7 @@ Public Class frmMainMenu
 
     Private Sub ShowChild(ByVal child As Form)
         child.MdiParent = Me.MdiParent
-        Try
-            child.Show()
-        Catch ex As NullReferenceException When child.IsDisposed
-            ' Mono fails to finish showing an MDI child that closed itself while loading.
-        End Try
+        child.Show()
         If child.IsDisposed Then Exit Sub
         child.Left = CInt((Me.MdiParent.Width - child.Width) / 2)
         child.Top = CInt((Me.MdiParent.Height - child.Height) / 2)

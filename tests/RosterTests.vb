@@ -53,7 +53,9 @@ Public Class RosterTests
     Public Sub OpeningWithoutACommencementDateRefuses()
         Query("UPDATE tblWorkplace SET RosterCommencementDate = NULL")
         Raise(Open(New frmMainMenu), "btnRoster_Click")
-        Application.DoEvents()
+        For i As Integer = 1 To 5
+            Application.DoEvents()
+        Next
         Assert.True(Seen("The Commencement date has not been set. Cannot open Roster"))
         Assert.Empty(MainWindow.MdiChildren.OfType(Of Roster))
         Assert.Equal(0, Read("SELECT * FROM tblWeekNo").Rows.Count)
