@@ -65,6 +65,10 @@ Partial Public Class Admin
 
             ' trap deleting events
             AddHandler Me.dsEmploymentCategories.Tables(0).RowDeleting, AddressOf Me.dgEmploymentCategories_RowDeleting
+            ' put back a row whose delete was declined or refused
+            AddHandler Me.dsRosterType.Tables(0).RowDeleted, AddressOf Me.subKeepDeletedRow
+            AddHandler Me.dsEmploymentGroups.Tables(0).RowDeleted, AddressOf Me.subKeepDeletedRow
+            AddHandler Me.dsEmploymentCategories.Tables(0).RowDeleted, AddressOf Me.subKeepDeletedRow
             ' handle all key presses
             AddHandler txtNewStartTime.KeyPress, AddressOf TimeKeyPress
             AddHandler txtNewStartTime.TextChanged, AddressOf TimeTextChanged
@@ -353,9 +357,11 @@ Partial Public Class Admin
             ' Add new data is not allowed
             dvRosterType.AllowNew = False
 
-            ' Store the current roster type
-            intCurrentRosterTypeID = CInt(dsRosterType.Tables(0).Rows(0).Item(0))
-            strCurrentRosterType = CStr(dsRosterType.Tables(0).Rows(0).Item(1))
+            ' Store the current roster type, unless one is chosen already
+            If intCurrentRosterTypeID = 0 Then
+                intCurrentRosterTypeID = CInt(dsRosterType.Tables(0).Rows(0).Item(0))
+                strCurrentRosterType = CStr(dsRosterType.Tables(0).Rows(0).Item(1))
+            End If
 
             ' Fill the Roster Types Datagrid
             subFillRosterTypedg()
@@ -418,9 +424,11 @@ Partial Public Class Admin
             ' Add new data is not allowed
             dvEmploymentGroups.AllowNew = False
 
-            ' populate Employment Group datagrid with data
-            intCurrentEmploymentGroupID = CInt(dsEmploymentGroups.Tables(0).Rows(0).Item(0))
-            strCurrentEmploymentGroup = CStr(dsEmploymentGroups.Tables(0).Rows(0).Item(1))
+            ' populate Employment Group datagrid with data, keeping a group chosen already
+            If intCurrentEmploymentGroupID = 0 Then
+                intCurrentEmploymentGroupID = CInt(dsEmploymentGroups.Tables(0).Rows(0).Item(0))
+                strCurrentEmploymentGroup = CStr(dsEmploymentGroups.Tables(0).Rows(0).Item(1))
+            End If
             subFillEmploymentGroupsdg()
 
         Catch excError As Exception

@@ -513,13 +513,11 @@ Partial Public Class Admin
         Try
             ' No is the default button, so Enter keeps the row.
             If MessageBox.Show("Do you wish to delete this row?", "Delete Roster Type", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> Windows.Forms.DialogResult.Yes Then
-                e.Row.CancelEdit()
+                blnKeepDeletedRow = True
             Else
-                ' The check reads the table row at the grid's current index, not e.Row, and takes
-                ' its first column as the Roster Type ID. Table order and grid order must match
-                ' for the right type to be checked.
-                If fnEmploymentGroupExists(CInt(dsRosterType.Tables(0).Rows(dgRosterTypes.CurrentRowIndex).Item(0))) = True Then
-                    e.Row.CancelEdit()
+                ' The check takes the deleted row's first column as the Roster Type ID.
+                If fnEmploymentGroupExists(CInt(e.Row.Item(0))) = True Then
+                    blnKeepDeletedRow = True
                     ' A roster type that still has employment groups is kept; groups must be
                     ' removed first.
                     MessageBox.Show("Employment Group(s) exists for this Roster Type. Cannot Delete.", "Delete Roster Type", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -535,5 +533,16 @@ Partial Public Class Admin
 
     Private Sub dgEmploymentGroups_RowDeleted(ByVal sender As Object, ByVal e As System.Data.DataRowChangeEventArgs)
         blnIsDirty = True
+    End Sub
+
+    ''' <summary>
+    ''' A RowDeleting handler cannot stop the delete, so a row whose delete it declined or refused
+    ''' is put back here, and Update leaves it in the database.
+    ''' </summary>
+    Private Sub subKeepDeletedRow(ByVal sender As Object, ByVal e As System.Data.DataRowChangeEventArgs)
+        If blnKeepDeletedRow Then
+            blnKeepDeletedRow = False
+            e.Row.RejectChanges()
+        End If
     End Sub
 End Class

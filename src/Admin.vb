@@ -155,6 +155,7 @@ Partial Public Class Admin
     ''' Starts as False until it is set.
     ''' </summary>
     Private blnInitialSetupDone As Boolean       'variable to hold whether there is already a workplace or not
+    Private blnKeepDeletedRow As Boolean        'set when a RowDeleting check declines or refuses the delete
 
 #Region " Windows Form Designer generated code "
 

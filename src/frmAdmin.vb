@@ -26,8 +26,9 @@ Partial Public Class Admin
     '****************************************************************************************
 
     ''' <summary>
-    ''' This runs before a group row is removed, and CancelEdit is how a refusal is signalled. It
-    ''' has no Handles clause, so it acts only once it is attached with AddHandler.
+    ''' This runs before a group row is removed, and blnKeepDeletedRow is how a refusal is signalled:
+    ''' subKeepDeletedRow puts the row back. It has no Handles clause, so it acts only once it is
+    ''' attached with AddHandler.
     ''' </summary>
     Private Sub dgEmploymentGroups_RowDeleting(ByVal sender As Object, ByVal e As System.Data.DataRowChangeEventArgs)
         '****************************************************************************************
@@ -57,15 +58,15 @@ Partial Public Class Admin
             'Get User Confirmation for the Delete
             '**************************************************************************************************
             If MessageBox.Show("Do you wish to delete this row?", "Delete Employment Group Type", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> DialogResult.Yes Then
-                e.Row.CancelEdit()
+                blnKeepDeletedRow = True
                 Exit Sub
             End If
             '**************************************************************************************************
             'Check that records do not exist that reference this record
             '**************************************************************************************************
-            If fnEmploymentCategoryExists(CInt(dsEmploymentGroups.Tables(0).Rows(dgEmploymentGroups.CurrentRowIndex)(0))) Then
+            If fnEmploymentCategoryExists(CInt(e.Row(0))) Then
                 MessageBox.Show("Employment Categories exist for this Employment Group. Cannot Delete.", "Delete Employment Group", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                e.Row.CancelEdit()
+                blnKeepDeletedRow = True
                 Exit Sub
             End If
             ' This marks that a confirmed delete is pending.
@@ -77,7 +78,7 @@ Partial Public Class Admin
 
     ''' <summary>
     ''' This follows the same rules as the group delete: confirmation first, then a reference check,
-    ''' with CancelEdit as the refusal.
+    ''' with blnKeepDeletedRow as the refusal.
     ''' </summary>
     Private Sub dgEmploymentCategories_RowDeleting(ByVal sender As Object, ByVal e As System.Data.DataRowChangeEventArgs)
         '****************************************************************************************
@@ -106,7 +107,7 @@ Partial Public Class Admin
             'Get User Confirmation for the Delete
             '**************************************************************************************************
             If MessageBox.Show("Do you wish to delete this row?", "Delete Employment Category", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> DialogResult.Yes Then
-                e.Row.CancelEdit()
+                blnKeepDeletedRow = True
                 ' RejectChanges also restores the row's original values, which undoes any edits
                 ' made before the delete was attempted.
                 e.Row.RejectChanges()
@@ -115,9 +116,9 @@ Partial Public Class Admin
             '**************************************************************************************************
             'Check that records do not exist that reference this record
             '**************************************************************************************************
-            If fnRosterExistsForCategory(CInt(dsEmploymentGroups.Tables(0).Rows(dgEmploymentGroups.CurrentRowIndex)(0))) Then
+            If fnRosterExistsForCategory(CInt(e.Row(0))) Then
                 MessageBox.Show("Roster exists for this Employment Category. Cannot Delete.", "Delete Employment Category", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                e.Row.CancelEdit()
+                blnKeepDeletedRow = True
                 Exit Sub
             End If
             blnIsDirty = True
@@ -432,6 +433,7 @@ Partial Public Class Admin
             subFillEmploymentGroupsds()
             subFillEmploymentCategoriesds()
             subFillShiftHoursds()
+            subFillPenaltyPeriodsds()
             subFillPublicHolidaysds()
             ' With no roster types, groups or categories left, the group and category grids and
             ' their entry controls are hidden.
@@ -557,9 +559,9 @@ Partial Public Class Admin
             Else
                 lngDayValueFromWeekday = Weekday(CDate(dtpRosterCommencement.Text)) - 1
             End If
-            ' WeekdayName reads the index relative to FirstDayOfWeek.System, which is the first
-            ' day of the week set in the machine's regional settings.
-            txtWeekStartDayName.Text = WeekdayName(lngDayValueFromWeekday, False, FirstDayOfWeek.System)
+            ' WeekdayName reads the index relative to FirstDayOfWeek.Monday, as the index above is
+            ' Monday-based.
+            txtWeekStartDayName.Text = WeekdayName(lngDayValueFromWeekday, False, FirstDayOfWeek.Monday)
             ' The stored value is a different index from the one used for the name. It is Weekday
             ' - 1, so Sunday = 0 and Monday = 1 through Saturday = 6. A Sunday start uses index 7
             ' for the name above but stores 0 here.
@@ -628,9 +630,9 @@ Partial Public Class Admin
     End Sub
 
     ''' <summary>
-    ''' This returns the loaded flag for "Retail" or "BOH" from tblWorkplace. The connection must
-    ''' already be open, because this function does not open it. With several rows the last one read
-    ''' wins; with no rows, or on an exception, it returns False.
+    ''' This returns the loaded flag for "Retail" or "BOH" from tblWorkplace, opening the connection
+    ''' when it is closed. With several rows the last one read wins; with no rows, or on an
+    ''' exception, it returns False.
     ''' </summary>
     Private Function fnCheckDefaultsLoaded(ByVal strDefaultType As String) As Boolean
         '****************************************************************************************
@@ -666,6 +668,9 @@ Partial Public Class Admin
             End Select
 
             oCMD = New System.Data.OleDb.OleDbCommand(sCMD, OleDbConnection1)
+            If oCMD.Connection.State = ConnectionState.Closed Then
+                oCMD.Connection.Open()
+            End If
             oRDR = oCMD.ExecuteReader()
             oCMD.CommandText = sCMD
 
