@@ -693,6 +693,7 @@ Partial Public Class Admin
                 ' 220 fits the 180 name column plus the 10 row header, leaving 30 pixels for
                 ' borders and the scroll bar.
                 .Width = 220
+                .DataSource = Nothing
                 .DataSource = dvRosterType
 
                 .BackgroundColor = Color.BlanchedAlmond

@@ -36,6 +36,7 @@ Partial Public Class Admin
             dvEmploymentCategories.RowFilter = "EmploymentGroupID = " & CStr(intCurrentEmploymentGroupID)
             With dgEmploymentCategories
                 .Width = 370
+                .DataSource = Nothing
                 .DataSource = dvEmploymentCategories
                 .BackgroundColor = Color.BlanchedAlmond
                 .BackColor = Color.White
@@ -114,6 +115,7 @@ Partial Public Class Admin
         Try
             dvEmploymentGroups.RowFilter = "RosterTypeID = " & CStr(intCurrentRosterTypeID)
             With dgEmploymentGroups
+                .DataSource = Nothing
                 .DataSource = dvEmploymentGroups
                 .BackgroundColor = Color.BlanchedAlmond
                 .BackColor = Color.White
@@ -167,6 +169,7 @@ Partial Public Class Admin
 
         Try
             With dgPenaltyPeriods
+                .DataSource = Nothing
                 .DataSource = dvPenaltyPeriods
                 .BackgroundColor = Color.BlanchedAlmond
                 .BackColor = Color.White
@@ -250,6 +253,7 @@ Partial Public Class Admin
         Try
             With dgShiftHours
                 .Width = 280
+                .DataSource = Nothing
                 .DataSource = dvShiftHours
                 .BackgroundColor = Color.BlanchedAlmond
                 .BackColor = Color.White
@@ -310,6 +314,7 @@ Partial Public Class Admin
         Try
             With dgPublicHolidays
                 .Width = 240
+                .DataSource = Nothing
                 .DataSource = dvPublicHolidays
                 .BackgroundColor = Color.BlanchedAlmond
                 .BackColor = Color.White
