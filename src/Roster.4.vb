@@ -70,52 +70,52 @@ Partial Public Class Roster
             ' WeekdayName accepts only 1 to 7, so a remainder of 0 is shown as day 7. A start day
             ' of 3 gives the labels 3, 4, 5, 6, 7, 1, 2.
             If (intX Mod 7) = 0 Then
-                lblDay1.Text = WeekdayName(7)
+                lblDay1.Text = WeekdayName(7, False, FirstDayOfWeek.Monday)
                 lblDay1.Tag = 7
             Else
-                lblDay1.Text = WeekdayName(intX Mod 7)
+                lblDay1.Text = WeekdayName(intX Mod 7, False, FirstDayOfWeek.Monday)
                 lblDay1.Tag = intX Mod 7
             End If
             If ((intX + 1) Mod 7) = 0 Then
-                lblDay2.Text = WeekdayName(7)
+                lblDay2.Text = WeekdayName(7, False, FirstDayOfWeek.Monday)
                 lblDay2.Tag = 7
             Else
-                lblDay2.Text = WeekdayName((intX + 1) Mod 7)
+                lblDay2.Text = WeekdayName((intX + 1) Mod 7, False, FirstDayOfWeek.Monday)
                 lblDay2.Tag = (intX + 1) Mod 7
             End If
             If ((intX + 2) Mod 7) = 0 Then
-                lblDay3.Text = WeekdayName(7)
+                lblDay3.Text = WeekdayName(7, False, FirstDayOfWeek.Monday)
                 lblDay3.Tag = 7
             Else
-                lblDay3.Text = WeekdayName((intX + 2) Mod 7)
+                lblDay3.Text = WeekdayName((intX + 2) Mod 7, False, FirstDayOfWeek.Monday)
                 lblDay3.Tag = (intX + 2) Mod 7
             End If
             If ((intX + 3) Mod 7) = 0 Then
-                lblDay4.Text = WeekdayName(7)
+                lblDay4.Text = WeekdayName(7, False, FirstDayOfWeek.Monday)
                 lblDay4.Tag = 7
             Else
-                lblDay4.Text = WeekdayName((intX + 3) Mod 7)
+                lblDay4.Text = WeekdayName((intX + 3) Mod 7, False, FirstDayOfWeek.Monday)
                 lblDay4.Tag = (intX + 3) Mod 7
             End If
             If ((intX + 4) Mod 7) = 0 Then
-                lblDay5.Text = WeekdayName(7)
+                lblDay5.Text = WeekdayName(7, False, FirstDayOfWeek.Monday)
                 lblDay5.Tag = 7
             Else
-                lblDay5.Text = WeekdayName((intX + 4) Mod 7)
+                lblDay5.Text = WeekdayName((intX + 4) Mod 7, False, FirstDayOfWeek.Monday)
                 lblDay5.Tag = (intX + 4) Mod 7
             End If
             If ((intX + 5) Mod 7) = 0 Then
-                lblDay6.Text = WeekdayName(7)
+                lblDay6.Text = WeekdayName(7, False, FirstDayOfWeek.Monday)
                 lblDay6.Tag = 7
             Else
-                lblDay6.Text = WeekdayName((intX + 5) Mod 7)
+                lblDay6.Text = WeekdayName((intX + 5) Mod 7, False, FirstDayOfWeek.Monday)
                 lblDay6.Tag = (intX + 5) Mod 7
             End If
             If ((intX + 6) Mod 7) = 0 Then
-                lblDay7.Text = WeekdayName(7)
+                lblDay7.Text = WeekdayName(7, False, FirstDayOfWeek.Monday)
                 lblDay7.Tag = 7
             Else
-                lblDay7.Text = WeekdayName((intX + 6) Mod 7)
+                lblDay7.Text = WeekdayName((intX + 6) Mod 7, False, FirstDayOfWeek.Monday)
                 lblDay7.Tag = (intX + 6) Mod 7
             End If
             '**fix width on last col to cover dgRoster.Width

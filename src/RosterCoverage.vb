@@ -74,7 +74,7 @@ Public Class RosterCoverage
             ' WeekdayName throws for numbers outside 1 to 7. The catch then leaves the designer's
             ' title "Roster Coverage" in place while the grid is already filled. DateValue drops
             ' any time part before formatting.
-            Me.Text = "Roster Coverage for " & WeekdayName(intdayofWeek) & " " & Format(DateValue(dtRosterdate), "dd MMM yyyy")
+            Me.Text = "Roster Coverage for " & WeekdayName(intdayofWeek, False, FirstDayOfWeek.Monday) & " " & Format(DateValue(dtRosterdate), "dd MMM yyyy")
 
         Catch ExcpError As System.Exception
             MessageBox.Show("A System Exception has occurred in routine - RosterCoverage_Load: " & ExcpError.Message, "Error Detected", MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -67,7 +67,7 @@ Public Class RosterTests
         Assert.Equal(21, Read("SELECT * FROM tblRoster WHERE WeekNo = 1").Rows.Count)
         Assert.Equal({"Ann", "Bob"}, Shown(form).Cast(Of DataRowView).Select(Function(r) CStr(r("EmployeeName"))))
         Assert.Equal("Cost", form.dgRosterType.TableStyles(0).GridColumnStyles(17).HeaderText)
-        Assert.Equal({"2/3", "8/3", "March 2026", "0hr 00m", "$0.00"}, {form.lblday1Date.Text, form.lblDay7Date.Text, form.lblAccrualMonth.Text, form.lblTotalTime1.Text, form.lblTotalCost7.Text})
+        Assert.Equal({"Monday", "2/3", "Sunday", "8/3", "March 2026", "0hr 00m", "$0.00"}, {form.lblDay1.Text, form.lblday1Date.Text, form.lblDay7.Text, form.lblDay7Date.Text, form.lblAccrualMonth.Text, form.lblTotalTime1.Text, form.lblTotalCost7.Text})
         Assert.Equal("Retail", CType(form.dgWeeklyTotals.DataSource, DataView)(0)("RosterType"))
         Assert.Empty(Messages)
     End Sub
