@@ -262,20 +262,6 @@ Namespace Global.CrystalDecisions.Windows.Forms
         Private ReadOnly mHeader As Global.System.Windows.Forms.Label
         Private mBody As Global.System.Windows.Forms.Control
 
-        Private mActiveViewIndex As Integer = -1
-        Private mDisplayBackgroundEdge As Boolean = True
-        Private mDisplayGroupTree As Boolean = True
-        Private mDisplayToolbar As Boolean = True
-        Private mShowCloseButton As Boolean = True
-        Private mShowExportButton As Boolean = True
-        Private mShowGotoPageButton As Boolean = True
-        Private mShowGroupTreeButton As Boolean = True
-        Private mShowPageNavigateButtons As Boolean = True
-        Private mShowPrintButton As Boolean = True
-        Private mShowRefreshButton As Boolean = True
-        Private mShowTextSearchButton As Boolean = True
-        Private mShowZoomButton As Boolean = True
-
         Public Sub New()
             MyBase.New()
             mHeader = New Global.System.Windows.Forms.Label()
@@ -309,122 +295,19 @@ Namespace Global.CrystalDecisions.Windows.Forms
             Global.CrystalDecisions.CrystalReports.Engine.StandInPrinter.Print(mReport, 1)
         End Sub
 
-        Public Property ActiveViewIndex() As Integer
-            Get
-                Return mActiveViewIndex
-            End Get
-            Set(ByVal value As Integer)
-                mActiveViewIndex = value
-            End Set
-        End Property
-
-        Public Property DisplayBackgroundEdge() As Boolean
-            Get
-                Return mDisplayBackgroundEdge
-            End Get
-            Set(ByVal value As Boolean)
-                mDisplayBackgroundEdge = value
-            End Set
-        End Property
-
-        Public Property DisplayGroupTree() As Boolean
-            Get
-                Return mDisplayGroupTree
-            End Get
-            Set(ByVal value As Boolean)
-                mDisplayGroupTree = value
-            End Set
-        End Property
-
-        Public Property DisplayToolbar() As Boolean
-            Get
-                Return mDisplayToolbar
-            End Get
-            Set(ByVal value As Boolean)
-                mDisplayToolbar = value
-            End Set
-        End Property
-
-        Public Property ShowCloseButton() As Boolean
-            Get
-                Return mShowCloseButton
-            End Get
-            Set(ByVal value As Boolean)
-                mShowCloseButton = value
-            End Set
-        End Property
-
-        Public Property ShowExportButton() As Boolean
-            Get
-                Return mShowExportButton
-            End Get
-            Set(ByVal value As Boolean)
-                mShowExportButton = value
-            End Set
-        End Property
-
-        Public Property ShowGotoPageButton() As Boolean
-            Get
-                Return mShowGotoPageButton
-            End Get
-            Set(ByVal value As Boolean)
-                mShowGotoPageButton = value
-            End Set
-        End Property
-
-        Public Property ShowGroupTreeButton() As Boolean
-            Get
-                Return mShowGroupTreeButton
-            End Get
-            Set(ByVal value As Boolean)
-                mShowGroupTreeButton = value
-            End Set
-        End Property
-
-        Public Property ShowPageNavigateButtons() As Boolean
-            Get
-                Return mShowPageNavigateButtons
-            End Get
-            Set(ByVal value As Boolean)
-                mShowPageNavigateButtons = value
-            End Set
-        End Property
-
-        Public Property ShowPrintButton() As Boolean
-            Get
-                Return mShowPrintButton
-            End Get
-            Set(ByVal value As Boolean)
-                mShowPrintButton = value
-            End Set
-        End Property
-
-        Public Property ShowRefreshButton() As Boolean
-            Get
-                Return mShowRefreshButton
-            End Get
-            Set(ByVal value As Boolean)
-                mShowRefreshButton = value
-            End Set
-        End Property
-
-        Public Property ShowTextSearchButton() As Boolean
-            Get
-                Return mShowTextSearchButton
-            End Get
-            Set(ByVal value As Boolean)
-                mShowTextSearchButton = value
-            End Set
-        End Property
-
-        Public Property ShowZoomButton() As Boolean
-            Get
-                Return mShowZoomButton
-            End Get
-            Set(ByVal value As Boolean)
-                mShowZoomButton = value
-            End Set
-        End Property
+        Public Property ActiveViewIndex() As Integer = -1
+        Public Property DisplayBackgroundEdge() As Boolean = True
+        Public Property DisplayGroupTree() As Boolean = True
+        Public Property DisplayToolbar() As Boolean = True
+        Public Property ShowCloseButton() As Boolean = True
+        Public Property ShowExportButton() As Boolean = True
+        Public Property ShowGotoPageButton() As Boolean = True
+        Public Property ShowGroupTreeButton() As Boolean = True
+        Public Property ShowPageNavigateButtons() As Boolean = True
+        Public Property ShowPrintButton() As Boolean = True
+        Public Property ShowRefreshButton() As Boolean = True
+        Public Property ShowTextSearchButton() As Boolean = True
+        Public Property ShowZoomButton() As Boolean = True
 
         Private Sub OnReportDataChanged(ByVal sender As Object, ByVal e As EventArgs)
             ShowReport()
