@@ -13,9 +13,8 @@ Public Class SetupTests
         Return Child(Of Admin)()
     End Function
 
-    ''' <summary>Rows as "a b,c d". Query can't open beside the form's connection, so that is closed.</summary>
+    ''' <summary>Rows as "a b,c d".</summary>
     Private Shared Function Read(ByVal setup As Admin, ByVal sql As String) As String
-        setup.OleDbConnection1.Close()
         Return String.Join(",", Query(sql).Select().Select(Function(r) String.Join(" ", r.ItemArray)))
     End Function
 
