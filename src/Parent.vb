@@ -328,7 +328,7 @@ Public Class Parent
     End Sub
 
     Private Sub MenuInstallHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuInstallHelp.Click
-        System.Diagnostics.Process.Start("http://www.rosterhelp.example/copy.asp?sect=help&page=help-install-talnevel")
+        System.Diagnostics.Process.Start("xdg-open", "http://www.rosterhelp.example/copy.asp?sect=help&page=help-install-talnevel")
     End Sub
 
 End Class

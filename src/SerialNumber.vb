@@ -96,7 +96,7 @@ Partial Public Class SerialNumber
         ws = CType(appReader.GetValue("purchasewebaddress", GetType(String)), String)
       
 
-        Process.Start(ws + txtSerial.Text)
+        Process.Start("xdg-open", ws + txtSerial.Text)
 
     End Sub
 

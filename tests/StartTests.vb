@@ -35,6 +35,22 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub OrderNowOpensThePurchaseAddressWithTheSerial()
+        Dim activation As SerialNumber = Open(New SerialNumber)
+        Assert.NotEqual("", activation.txtSerial.Text)
+        Assert.Equal({"http://localhost/talnevel/order?serial=" & activation.txtSerial.Text}, Opened(Sub() Raise(activation, "btnOrderNow_Click")))
+        Assert.False(activation.IsDisposed)
+    End Sub
+
+    <Fact>
+    Public Sub HelpInstallingOpensTheHelpAddress()
+        Dim main As New Parent
+        Assert.Equal({"http://www.rosterhelp.example/copy.asp?sect=help&page=help-install-talnevel"}, Opened(Sub() Raise(main, "MenuInstallHelp_Click")))
+        Assert.False(main.IsDisposed)
+        main.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub KeysToggleAndCloseTheActiveChild()
         Dim main As New Parent With {.WindowState = FormWindowState.Normal}
         main.Show()

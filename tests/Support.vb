@@ -81,6 +81,23 @@ Public MustInherit Class FormTest
         Next
     End Sub
 
+    ''' <summary>The addresses that the desktop's opener got from an action: BROWSER names a script of
+    ''' the test's own, which xdg-open hands each address to and which appends it to a file.</summary>
+    Protected Shared Function Opened(ByVal action As Action) As String()
+        Dim folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "TalneVel-opener-" & Guid.NewGuid().ToString("N"))).FullName
+        Dim script As String = Path.Combine(folder, "browser"), received As String = Path.Combine(folder, "received")
+        File.WriteAllText(script, "echo ""$1"" >> '" & received & "'" & vbLf)
+        Environment.SetEnvironmentVariable("BROWSER", "sh " & script)
+        action()
+        Dim deadline As Date = Now.AddSeconds(20)
+        While Not File.Exists(received) AndAlso Now < deadline
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        End While
+        Threading.Thread.Sleep(200)
+        Return If(File.Exists(received), File.ReadAllLines(received), New String() {})
+    End Function
+
     ''' <summary>Runs SQL on the test database, to set up rows and to read what a job wrote.</summary>
     Protected Shared Function Query(ByVal sql As String) As DataTable
         Using connection As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "TalneVel-tests.db") & ";Journal Mode=WAL")
