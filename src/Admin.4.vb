@@ -319,6 +319,9 @@ Partial Public Class Admin
     ''' </summary>
     Private Sub subFillRosterTypeds()
         Try
+            ' The grid lets go of its rows while they are refilled: Mono's DataGrid stops following
+            ' clicks when its first row arrives while it is bound to an emptied table.
+            dgRosterTypes.DataSource = Nothing
             ' Clear out existing dataset
             dsRosterType.Clear()
 
@@ -382,6 +385,7 @@ Partial Public Class Admin
     Private Sub subFillEmploymentGroupsds()
         Try
             ' Clear out existing dataset
+            dgEmploymentGroups.DataSource = Nothing
             dsEmploymentGroups.Clear()
 
             Dim strCMDtext As String
@@ -442,6 +446,7 @@ Partial Public Class Admin
     Private Sub subFillEmploymentCategoriesds()
         Try
             ' Clear out existing dataset
+            dgEmploymentCategories.DataSource = Nothing
             dsEmploymentCategories.Clear()
 
             Dim strCMDtext As String
@@ -505,6 +510,7 @@ Partial Public Class Admin
     Private Sub subFillShiftHoursds()
         Try
             ' Clear out existing dataset
+            dgShiftHours.DataSource = Nothing
             dsShiftHours.Clear()
 
             Dim strCMDtext As String
@@ -554,6 +560,7 @@ Partial Public Class Admin
 
         Try
             ' Clear out existing dataset
+            dgPublicHolidays.DataSource = Nothing
             dsPublicHolidays.Clear()
 
             Dim strCMDtext As String
@@ -604,6 +611,7 @@ Partial Public Class Admin
     Private Sub subFillPenaltyPeriodsds()
         Try
             ' Clear out existing dataset
+            dgPenaltyPeriods.DataSource = Nothing
             dsPenaltyPeriods.Clear()
 
             Dim strCMDtext As String
@@ -693,7 +701,6 @@ Partial Public Class Admin
                 ' 220 fits the 180 name column plus the 10 row header, leaving 30 pixels for
                 ' borders and the scroll bar.
                 .Width = 220
-                .DataSource = Nothing
                 .DataSource = dvRosterType
 
                 .BackgroundColor = Color.BlanchedAlmond

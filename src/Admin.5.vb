@@ -33,10 +33,10 @@ Partial Public Class Admin
         Try
             ' For example, with group 3 the filter becomes "EmploymentGroupID = 3". Only that
             ' group's categories are shown, but the whole table is still sent on save.
+            dgEmploymentCategories.DataSource = Nothing
             dvEmploymentCategories.RowFilter = "EmploymentGroupID = " & CStr(intCurrentEmploymentGroupID)
             With dgEmploymentCategories
                 .Width = 370
-                .DataSource = Nothing
                 .DataSource = dvEmploymentCategories
                 .BackgroundColor = Color.BlanchedAlmond
                 .BackColor = Color.White
@@ -113,9 +113,9 @@ Partial Public Class Admin
         Dim tcbEmploymentGroup As DataGridTextBoxColumn = New DataGridTextBoxColumn
 
         Try
+            dgEmploymentGroups.DataSource = Nothing
             dvEmploymentGroups.RowFilter = "RosterTypeID = " & CStr(intCurrentRosterTypeID)
             With dgEmploymentGroups
-                .DataSource = Nothing
                 .DataSource = dvEmploymentGroups
                 .BackgroundColor = Color.BlanchedAlmond
                 .BackColor = Color.White
@@ -169,7 +169,6 @@ Partial Public Class Admin
 
         Try
             With dgPenaltyPeriods
-                .DataSource = Nothing
                 .DataSource = dvPenaltyPeriods
                 .BackgroundColor = Color.BlanchedAlmond
                 .BackColor = Color.White
@@ -253,7 +252,6 @@ Partial Public Class Admin
         Try
             With dgShiftHours
                 .Width = 280
-                .DataSource = Nothing
                 .DataSource = dvShiftHours
                 .BackgroundColor = Color.BlanchedAlmond
                 .BackColor = Color.White
@@ -314,7 +312,6 @@ Partial Public Class Admin
         Try
             With dgPublicHolidays
                 .Width = 240
-                .DataSource = Nothing
                 .DataSource = dvPublicHolidays
                 .BackgroundColor = Color.BlanchedAlmond
                 .BackColor = Color.White

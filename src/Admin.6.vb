@@ -268,11 +268,15 @@ Partial Public Class Admin
             Call subFillPenaltyPeriodsdg()
 
             txtNewPenaltyPeriod.Text = ""
-            cboNewDayofWeek.Text = ""
+            ' Clearing a bound combo under Mono first moves its list to the first row, which it
+            ' selects again; the second clear holds.
+            cboNewDayofWeek.SelectedIndex = -1
+            cboNewDayofWeek.SelectedIndex = -1
             txtNewStartTime.Text = ""
             txtNewFinishTime.Text = ""
             txtNewRate.Text = ""
-            cboNewRosterType.Text = ""
+            cboNewRosterType.SelectedIndex = -1
+            cboNewRosterType.SelectedIndex = -1
 
             Call subHourglass(Me, False)
         Catch exp As Exception

@@ -905,7 +905,13 @@ Public Class Utils
                                         If DissembleTag(grp.Tag, 0) = CStr(dDS.Tables(0).Columns(iCounter).ColumnName) Then
                                             strFieldType = LCase(DissembleTag(grp.Tag, 2))
                                             If strFieldType = "date" Then
-                                                If Not IsDBNull(dDS.Tables(0).Rows(0).Item(iCounter)) Then grp.Text = Format(CDate(dDS.Tables(0).Rows(0).Item(iCounter).ToString), "dd-MMM-yyyy")
+                                                If IsDBNull(dDS.Tables(0).Rows(0).Item(iCounter)) Then
+                                                    ' no date saved: the control keeps its own
+                                                ElseIf TypeOf grp Is DateTimePicker Then
+                                                    CType(grp, DateTimePicker).Value = CDate(dDS.Tables(0).Rows(0).Item(iCounter))
+                                                Else
+                                                    grp.Text = Format(CDate(dDS.Tables(0).Rows(0).Item(iCounter).ToString), "dd-MMM-yyyy")
+                                                End If
                                             ElseIf strFieldType = "money" Then
                                                 grp.Text = Format(dDS.Tables(0).Rows(0).Item(iCounter), "$#,0.00")
                                             ElseIf strFieldType = "number" Then

@@ -18,8 +18,9 @@ Public Class SetupTests
         Return String.Join(",", Query(sql).Select().Select(Function(r) String.Join(" ", r.ItemArray)))
     End Function
 
+    ''' <summary>The rows a grid shows: none while it holds no view.</summary>
     Private Shared Function Shown(ByVal grid As DataGrid) As Integer
-        Return CType(grid.DataSource, DataView).Count
+        Return If(grid.DataSource Is Nothing, 0, CType(grid.DataSource, DataView).Count)
     End Function
 
     Private Shared Sub FillWorkplace(ByVal setup As Admin)
@@ -35,28 +36,17 @@ Public Class SetupTests
     End Sub
 
     Private Shared Sub DoubleClick(ByVal setup As Admin, ByVal grid As DataGrid, ByVal row As Integer)
-        ShowRows(grid)
+        ShowTab(grid.Parent)
         grid.CurrentRowIndex = row
         Raise(setup, grid.Name & "_DoubleClick")
     End Sub
 
     ''' <summary>Deletes a grid row as its Delete key does.</summary>
     Private Shared Sub DeleteRow(ByVal grid As DataGrid, ByVal row As Integer)
-        ShowRows(grid)
+        ShowTab(grid.Parent)
         grid.CurrentRowIndex = row
         grid.Select(row)
         [Call](grid, "ProcessDialogKey", Keys.Delete)
-    End Sub
-
-    ''' <summary>
-    ''' Shows a grid's tab and binds the grid again: Mono's grid misses the rows that a refill of a
-    ''' view without AllowNew brings (Windows shows them).
-    ''' </summary>
-    Private Shared Sub ShowRows(ByVal grid As DataGrid)
-        Dim view As Object = grid.DataSource
-        grid.DataSource = Nothing
-        grid.DataSource = view
-        ShowTab(grid.Parent)
     End Sub
 
     ''' <summary>
@@ -64,11 +54,20 @@ Public Class SetupTests
     ''' on Windows (Mono's grid keeps the row in edit).
     ''' </summary>
     Private Shared Sub Edit(ByVal grid As DataGrid, ByVal row As Integer, ByVal column As Integer, ByVal value As Object)
-        ShowRows(grid)
+        ShowTab(grid.Parent)
         Dim rows As BindingManagerBase = grid.BindingContext(grid.DataSource, grid.DataMember)
         rows.Position = row
         grid(row, column) = value
         rows.EndCurrentEdit()
+    End Sub
+
+    ''' <summary>A mouse press and release on a grid's cell, or on its row header with column -1.</summary>
+    Private Shared Sub ClickGrid(ByVal grid As DataGrid, ByVal row As Integer, ByVal column As Integer)
+        ShowTab(grid.Parent)
+        Dim cell As Rectangle = grid.GetCellBounds(row, Math.Max(column, 0))
+        Dim x As Integer = If(column < 0, cell.X - 3, cell.X + 4)
+        [Call](grid, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, x, cell.Y + 4, 0))
+        [Call](grid, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, x, cell.Y + 4, 0))
     End Sub
 
     <Fact>
@@ -409,5 +408,73 @@ Public Class SetupTests
         Raise(setup, "btnAddEmploymentCategory_Click")
         Assert.Equal("Chefs 1,Floor 2,Tills 2", Read(setup, "SELECT EmploymentGroup, RosterTypeID FROM tblEmploymentGroup"))
         Assert.Equal("Junior 2", Read(setup, "SELECT EmploymentCategory, EmploymentGroupID FROM tblEmployeeCategory"))
+    End Sub
+
+    <Fact>
+    Public Sub ASavedWorkplaceLoadsAgainAndSavesAgain()
+        Dim setup As Admin = OpenSetup()
+        FillWorkplace(setup)
+        setup.dtpRosterCommencement.Value = New Date(2026, 3, 4)
+        setup.txtWeeklySalesEstimate.Text = "25000"
+        Raise(setup, "btnUpdate_Click")
+        Raise(setup, "btnClose_Click")
+        setup = OpenSetup()
+        Assert.Equal({"03/04/2026", "$25,000.00", "Wednesday"}, {setup.dtpRosterCommencement.Value.ToString("MM/dd/yyyy"), setup.txtWeeklySalesEstimate.Text, setup.txtWeekStartDayName.Text})
+        Raise(setup, "btnUpdate_Click")
+        Assert.Empty(Messages)
+        Assert.Equal("2026-03-04 00:00:00 25000", Read(setup, "SELECT CAST(RosterCommencementDate AS TEXT), WeeklySalesEstimate FROM tblWorkplace"))
+    End Sub
+
+    <Fact>
+    Public Sub GridsFollowClicksAfterAnAdd()
+        Query("INSERT INTO tblRosterType (RosterType) VALUES ('Kitchen'), ('Retail'); INSERT INTO tblEmploymentGroup (EmploymentGroup, RosterTypeID) VALUES ('Chefs', 1), ('Floor', 2);" &
+              "INSERT INTO tblEmployeeCategory (EmploymentCategory, EmploymentGroupID) VALUES ('Junior', 2); INSERT INTO tblPublicHoliday VALUES ('2026-12-25 00:00:00', 'Christmas')")
+        Dim setup As Admin = OpenSetup()
+        FillWorkplace(setup)
+        setup.txtNewRosterType.Text = "Bar"
+        Raise(setup, "btnAddRosterType_Click")
+        ClickGrid(setup.dgRosterTypes, 1, -1)
+        Raise(setup, "dgRosterTypes_DoubleClick")
+        Assert.Equal("Kitchen", setup.dgEmploymentGroups.CaptionText)
+
+        ClickGrid(setup.dgRosterTypes, 2, -1)
+        Raise(setup, "dgRosterTypes_DoubleClick")
+        setup.txtNewEmploymentGroup.Text = "Bar Staff"
+        Raise(setup, "btnAddEmploymentGroup_Click")
+        ClickGrid(setup.dgEmploymentGroups, 1, -1)
+        Raise(setup, "dgEmploymentGroups_DoubleClick")
+        Assert.Equal({"Floor", "Junior"}, {setup.dgEmploymentCategories.CaptionText, CStr(setup.dgEmploymentCategories(0, 0))})
+
+        ShowTab(setup.tabPublicHolidays)
+        setup.txtAddPublicHoliday.Text = "New Year"
+        setup.dtpAddPublicHoliday.Value = New Date(2027, 1, 1)
+        Raise(setup, "btnAddPublicHoliday_Click")
+        ClickGrid(setup.dgPublicHolidays, 1, 0)
+        CType(setup.dgPublicHolidays.TableStyles(0).GridColumnStyles(0), DataGridTextBoxColumn).TextBox.Text = "New Year's Day"
+        ClickGrid(setup.dgPublicHolidays, 0, 0)
+        Raise(setup, "btnUpdate_Click")
+        Assert.Equal("Christmas,New Year's Day", Read(setup, "SELECT PublicHolidayName FROM tblPublicHoliday ORDER BY PublicHolidayDate"))
+    End Sub
+
+    <Fact>
+    Public Sub APenaltyPeriodAddLeavesTheDayAndRosterTypeUnchosen()
+        Query("INSERT INTO tblRosterType (RosterType) VALUES ('Kitchen'), ('Retail')")
+        Dim setup As Admin = OpenSetup()
+        For Each name As String In {"Night", "Late"}
+            setup.txtNewPenaltyPeriod.Text = name
+            setup.txtNewStartTime.Text = "18:00"
+            setup.txtNewFinishTime.Text = "23:00"
+            setup.txtNewRate.Text = "1.25"
+            If name = "Night" Then
+                setup.cboNewDayofWeek.SelectedIndex = 3
+                setup.cboNewRosterType.SelectedIndex = 1
+            End If
+            Raise(setup, "btnAddPenaltyPeriod_Click")
+        Next
+        Assert.Equal({"Please select the Day of the Week."}, Messages)
+        setup.cboNewDayofWeek.SelectedIndex = 2
+        Raise(setup, "btnAddPenaltyPeriod_Click")
+        Assert.Equal("Please select the Roster Type.", Messages.Last())
+        Assert.Equal("Night 2 3", Read(setup, "SELECT PenaltyPeriodName, RosterTypeID, DayofWeek FROM tblPenaltyPeriod"))
     End Sub
 End Class
