@@ -424,6 +424,9 @@ Partial Public Class Roster
             If dsWeeks.Tables(0).Rows.Count = 0 Then Exit Sub
             dtWeeks = dsWeeks.Tables(0)
             dvWeeks = dtWeeks.DefaultView
+            ' Mono's combo drops its choice when its list is refilled: it takes the list's position
+            ' again, as .NET's keeps it.
+            If Not cmWeeks Is Nothing Then cboWeekNo.SelectedIndex = cmWeeks.Position
         Catch ex As Exception 'General System Error Handler for the routine "subFillWeeks"
             MessageBox.Show("A System Exception has occurred in routine - subFillWeeks: " & ex.Message, "Error Detected", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

@@ -273,6 +273,11 @@ decTotalCost & " )"
 
 
         Try
+            ' The grid lets go of its rows while they are refilled, and takes them back after:
+            ' Mono's DataGrid stops following clicks when its first row arrives while it is bound
+            ' to an emptied table.
+            Dim objGridSource As Object = dgRosterType.DataSource
+            dgRosterType.DataSource = Nothing
             dsRoster.Clear()
             With dbRoster
 
@@ -312,6 +317,7 @@ decTotalCost & " )"
             dvRoster.AllowNew = False
             ' AllowEdit is left at its default, so rows can still be edited through the view.
             dvRoster.AllowDelete = False
+            dgRosterType.DataSource = objGridSource
 
             ' Read Roster Totals into dataset
             subFillRosterTotalsds()

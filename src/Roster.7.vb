@@ -83,6 +83,11 @@ Partial Public Class Roster
     ''' </summary>
     Protected Sub WeeksCurrencyManager_PositionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
+            ' Mono moves the week list before the combo reports its new choice: take that choice
+            ' here, once the week left is saved, as cboWeekNo_SelectedIndexChanged does.
+            If cmWeeks.Position >= 0 AndAlso cboWeekNo.SelectedIndex = cmWeeks.Position AndAlso intCurrentWeekNo <> cboWeekNo.SelectedValue Then
+                cboWeekNo_SelectedIndexChanged(cboWeekNo, e)
+            End If
 
             subBuildRosters(intCurrentWeekNo, True)
             subFillDataset()

@@ -32,7 +32,7 @@ Partial Public Class Roster
             ' Changes are applied and the rosters rebuilt before the query runs, so the print
             ' reads the database as it stands after those steps.
             subApplyChanges()
-            subBuildRosters(fnGetMaxWeekNo, True)
+            subBuildRosters(intCurrentWeekNo, True)
             ' Only current employees are selected, for the current week and roster type, sorted by
             ' roster type and then name. Both IDs are integers, so CStr gives plain digits in the
             ' SQL text.
@@ -147,7 +147,7 @@ Partial Public Class Roster
         subFillRosterTypes()
         ' This runs in the same order as the form's other refreshes: rosters and source data are
         ' filled before the totals, and headings are set before the grid is populated.
-        subBuildRosters(fnGetMaxWeekNo, True)
+        subBuildRosters(intCurrentWeekNo, True)
         subFillAvailability()
         subFillEmployeeLeave()
         subFillDataset()

@@ -45,6 +45,14 @@ Public Class RosterTests
         form.dgRosterType(row, column) = time
     End Sub
 
+    ''' <summary>A mouse press and release on a grid cell, or on the row's header with column -1.</summary>
+    Private Shared Sub ClickGrid(ByVal grid As DataGrid, ByVal row As Integer, ByVal column As Integer)
+        Dim cell As Rectangle = grid.GetCellBounds(row, Math.Max(column, 0))
+        Dim x As Integer = If(column < 0, cell.X - 5, cell.X + 4)
+        [Call](grid, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, x, cell.Y + 4, 0))
+        [Call](grid, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, x, cell.Y + 4, 0))
+    End Sub
+
     Private Shared Function Shown(ByVal form As Roster) As DataView
         Return form.dgRosterType.DataSource
     End Function
@@ -76,17 +84,16 @@ Public Class RosterTests
     Public Sub TheWeekButtonsComboAndTreeChooseWhatTheGridShows()
         Dim form As Roster = OpenRoster()
         Raise(form, "btnNewRoster_Click")
-        Assert.Equal("9/3", form.lblday1Date.Text)
+        Assert.Equal({"9/3", "Mon, 09 Mar 2026"}, {form.lblday1Date.Text, form.cboWeekNo.Text})
         For Each move As String() In {({"btnLeftOne_Click", "2/3"}), ({"btnRightOne_Click", "9/3"}), ({"btnLeftMost_Click", "2/3"}), ({"btnRightMost_Click", "9/3"})}
             Raise(form, move(0))
             Assert.Equal(move(1), form.lblday1Date.Text)
             Assert.Equal(move(1), CDate(Shown(form)(0)("WeekStartDate")).ToString("d/M"))
         Next
-        ' Mono moves the week list before it raises SelectedIndexChanged, the reverse of .NET, so the
-        ' rebuild that the move starts is run again once the handler has taken the chosen week.
+        Enter(form, 0, 2, #9:00:00 AM#)
         form.cboWeekNo.SelectedIndex = 1
-        Raise(form, "WeeksCurrencyManager_PositionChanged")
-        Assert.Equal("2/3", form.lblday1Date.Text)
+        Assert.Equal({"2/3", "2/3", "Mon, 02 Mar 2026"}, {form.lblday1Date.Text, CDate(Shown(form)(0)("WeekStartDate")).ToString("d/M"), form.cboWeekNo.Text})
+        Assert.Equal(#9:00:00 AM#, TimeValue(Read("SELECT StartTime FROM tblRoster WHERE WeekNo = 2 AND EmployeeID = 1 AND WeekDaySequence = 1").Rows(0)(0)))
         form.tvRosterTypes.SelectedNode = form.tvRosterTypes.Nodes(0).Nodes(1)
         Assert.Equal("Cat", Shown(form).Cast(Of DataRowView).Single()("EmployeeName"))
     End Sub
@@ -179,6 +186,32 @@ Public Class RosterTests
         Raise(form, "btnRosterFromLastWeek_Click")
         Assert.Equal({"21", "2026-03-16 00:00:00", "1899-12-30 09:00:00"}, Read(week & "3").Rows(0).ItemArray.Select(Function(v) CStr(v)))
         Assert.Equal({"16/3", "9"}, {form.lblday1Date.Text, CStr(CDate(Shown(form)(0)("Day1StartTime")).Hour)})
+    End Sub
+
+    <Fact>
+    Public Sub TheGridTakesClicksAndTypingAfterNewRoster()
+        Dim form As Roster = OpenRoster()
+        Raise(form, "btnNewRoster_Click")
+        ClickGrid(form.dgRosterType, 1, 2)
+        CType(form.dgRosterType.TableStyles(0).GridColumnStyles(2), DataGridTextBoxColumn).TextBox.Text = "09:00"
+        ClickGrid(form.dgRosterType, 0, 2)
+        Assert.Equal({0, 9}, {CDate(Shown(form)(0)("Day1StartTime")).Hour, CDate(Shown(form)(1)("Day1StartTime")).Hour})
+        ClickGrid(form.dgRosterType, 1, -1)
+        Raise(form, "dgRosterType_DoubleClick")
+        Assert.Equal("Bob", Child(Of EmployeeDetail)().txtName.Text)
+    End Sub
+
+    <Fact>
+    Public Sub PrintAndRefreshTakeTheWeekOnScreen()
+        Dim printer As String = Path.Combine(Path.GetTempPath(), "TalneVel-printer.txt")
+        File.Delete(printer)
+        Dim form As Roster = OpenRoster()
+        Raise(form, "btnNewRoster_Click")
+        Raise(form, "btnLeftOne_Click")
+        Raise(form, "btnPrintRoster_Click")
+        Assert.Contains("3/2/2026 12:00:00 AM" & vbTab & "Retail" & vbTab & "Ann", File.ReadAllText(printer))
+        Raise(form, "btnRefresh_Click")
+        Assert.Equal({"2/3", "2/3"}, {form.lblday1Date.Text, CDate(Shown(form)(0)("WeekStartDate")).ToString("d/M")})
     End Sub
 
     <Fact>
