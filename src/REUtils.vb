@@ -319,12 +319,13 @@ Module REUtils
                             "[tblPenaltyPeriod].[PenaltyPeriodRate] " & _
                      "FROM [tblPenaltyPeriod] " & _
                      "WHERE [tblPenaltyPeriod].[RosterTypeID] = " & dsEmployeeData.Tables(0).Rows(0)(4) & " AND " & _
-                            "[tblPenaltyPeriod].[DayofWeek] = " & DatePart(DateInterval.Weekday, DateAdd(DateInterval.Day, -1, dtRosterDate)) & " " & _
+                            "[tblPenaltyPeriod].[DayofWeek] = " & DatePart(DateInterval.Weekday, DateAdd(DateInterval.Day, -1, dtRosterDate)) Mod 7 & " " & _
                      "ORDER BY [tblPenaltyPeriod].[PenaltyPeriodStart] ASC "
 
 
             ' The DayofWeek matched above is the weekday of the day before dtRosterDate, with
-            ' DatePart counting Sunday as 1. savefnCalcCost uses the roster date itself, so the
+            ' DatePart counting Sunday as 1, taken Mod 7 as Setup stores it (Sunday 0 to Saturday
+            ' 6). savefnCalcCost uses the roster date itself, so the
             ' two read different tblPenaltyPeriod rows for the same date. The ORDER BY on
             ' PenaltyPeriodStart is what lets the cursor loop walk the periods forward.
             oledbCMD = oledbDA.SelectCommand.Connection.CreateCommand
@@ -508,7 +509,6 @@ Module REUtils
                                                         * dsEmployeeData.Tables(0).Rows(0)(1))
 
                                 dtMainStart = CDate(dsPenaltyPeriodData.Tables(0).Rows(i)(1))
-                                bIsMainStart = True
 
 
 
@@ -527,8 +527,7 @@ Module REUtils
                             End If
                         End If
 
-                    ElseIf TimeValue(CStr(dtFinishTime)) <> CDate("00:00") And _
-                                TimeValue(CStr(dsPenaltyPeriodData.Tables(0).Rows(i)(1))) = CDate("00:00") Then
+                    ElseIf TimeValue(CStr(dsPenaltyPeriodData.Tables(0).Rows(i)(1))) = CDate("00:00") Then
 
                         'Frequent occurrence
 
@@ -543,6 +542,13 @@ Module REUtils
 
                             bIsMainStart = True
 
+                        ElseIf TimeValue(CStr(dtFinishTime)) <> CDate("00:00") And _
+                                TimeValue(CStr(dtFinishTime)) <= TimeValue(CStr(dsPenaltyPeriodData.Tables(0).Rows(i)(0))) Then
+
+                            ' shift finishes before the PP starts
+                            dclTotalCost = dclTotalCost + fnCalcCost2(dtMainStart, dtFinishTime, dsEmployeeData.Tables(0).Rows(0)(1))
+                            bIsMainStart = True
+                            Exit For
 
                         Else
 
@@ -587,9 +593,10 @@ Module REUtils
             ' Now let's deduct the cost of the break
             ' If there is no break or the shift is not longer than
             ' the break threshold we are done
-            If dclBreakSize = 0 Or (DateDiff(DateInterval.Minute, TimeValue(CStr(dtStartTime)), TimeValue(CStr(dtFinishTime))) - dclBreakHoursThreshold * 60) <= 0 Then
+            If dclBreakSize = 0 Or ((DateDiff(DateInterval.Minute, TimeValue(CStr(dtStartTime)), TimeValue(CStr(dtFinishTime))) + 1440) Mod 1440 - dclBreakHoursThreshold * 60) <= 0 Then
                 ' The break applies only when the shift runs longer than BreakHoursThreshold
-                ' hours, so a shift of exactly the threshold keeps its full cost. fnCalcCost
+                ' hours, counting a 00:00 finish as midnight, so a shift of exactly the threshold
+                ' keeps its full cost. fnCalcCost
                 ' already holds the full shift cost, so leaving here returns it with no break
                 ' taken off.
                 Exit Function
@@ -607,6 +614,7 @@ Module REUtils
 
             ' The following code is similar to the above cases but
             ' works out the cost of the break
+            bIsMainStart = False
             If bIsPublicHoliday = True Then
                 ' The break is priced with the same rate rules as the shift, so the amount taken
                 ' off matches what was charged for those minutes.
@@ -709,7 +717,6 @@ Module REUtils
                                                         * dsEmployeeData.Tables(0).Rows(0)(1))
 
                                 dtMainStart = CDate(dsPenaltyPeriodData.Tables(0).Rows(i)(1))
-                                bIsMainStart = True
 
                             Else
 
@@ -725,8 +732,7 @@ Module REUtils
                             End If
                         End If
 
-                    ElseIf TimeValue(CStr(dtFinishTime)) <> CDate("00:00") And _
-                                TimeValue(CStr(dsPenaltyPeriodData.Tables(0).Rows(i)(1))) = CDate("00:00") Then
+                    ElseIf TimeValue(CStr(dsPenaltyPeriodData.Tables(0).Rows(i)(1))) = CDate("00:00") Then
 
                         If TimeValue(CStr(dtMainStart)) >= TimeValue(CStr(dsPenaltyPeriodData.Tables(0).Rows(i)(0))) Then
 
@@ -739,6 +745,13 @@ Module REUtils
                                                     * dsEmployeeData.Tables(0).Rows(0)(1)))
 
                             bIsMainStart = True
+                        ElseIf TimeValue(CStr(dtFinishTime)) <> CDate("00:00") And _
+                                TimeValue(CStr(dtFinishTime)) <= TimeValue(CStr(dsPenaltyPeriodData.Tables(0).Rows(i)(0))) Then
+
+                            ' break finishes before the PP starts
+                            dclBreakCost = dclBreakCost + fnCalcCost2(dtMainStart, dtFinishTime, dsEmployeeData.Tables(0).Rows(0)(1))
+                            bIsMainStart = True
+                            Exit For
                         Else
 
                             dclBreakCost = dclBreakCost + (fnCalcCost2(dtMainStart, _
@@ -755,6 +768,11 @@ Module REUtils
                     End If
 
                 Next
+            End If
+
+            ' Break time after the last period is normal time, as for the shift.
+            If bIsMainStart = False Then
+                dclBreakCost = dclBreakCost + fnCalcCost2(dtMainStart, dtFinishTime, dsEmployeeData.Tables(0).Rows(0)(1))
             End If
 
             ' The result is the shift cost less the break cost. For example, a 09:00 to 17:30
@@ -895,7 +913,7 @@ Module REUtils
 
                             ' shift finishes before the PP starts
                             ' Normal-Time Rules
-                            subTotalPenaltyRate(intEmployeeID, fnTotalMinutes(dtStartTime, dtFinishTime), 1, oledbConn)
+                            subTotalPenaltyRate(intEmployeeID, fnTotalMinutes(dtMainStart, dtFinishTime), 1, oledbConn)
                             bIsMainStart = True
 
                             ' Do not let program continue.
@@ -905,7 +923,7 @@ Module REUtils
                                 TimeValue(CStr(dtFinishTime)) <= TimeValue(CStr(dsPenaltyPeriod.Tables(0).Rows(i)(1))) Then
 
                                 'start and finish fall within PP
-                                subTotalPenaltyRate(intEmployeeID, fnTotalMinutes(dtStartTime, dtFinishTime), dsPenaltyPeriod.Tables(0).Rows(i)(2), oledbConn)
+                                subTotalPenaltyRate(intEmployeeID, fnTotalMinutes(dtMainStart, dtFinishTime), dsPenaltyPeriod.Tables(0).Rows(i)(2), oledbConn)
                                 bIsMainStart = True
                                 ' Do not let program continue.
                                 Exit For
@@ -968,8 +986,7 @@ Module REUtils
                             End If
                         End If
 
-                    ElseIf TimeValue(CStr(dtFinishTime)) <> CDate("00:00") And _
-                                TimeValue(CStr(dsPenaltyPeriod.Tables(0).Rows(i)(1))) = CDate("00:00") Then
+                    ElseIf TimeValue(CStr(dsPenaltyPeriod.Tables(0).Rows(i)(1))) = CDate("00:00") Then
 
                         If TimeValue(CStr(dtMainStart)) >= TimeValue(CStr(dsPenaltyPeriod.Tables(0).Rows(i)(0))) Then
 
@@ -977,6 +994,13 @@ Module REUtils
                             subTotalPenaltyRate(intEmployeeID, fnTotalMinutes(dtMainStart, dtFinishTime), dsPenaltyPeriod.Tables(0).Rows(i)(2), oledbConn)
                             bIsMainStart = True
 
+                        ElseIf TimeValue(CStr(dtFinishTime)) <> CDate("00:00") And _
+                                TimeValue(CStr(dtFinishTime)) <= TimeValue(CStr(dsPenaltyPeriod.Tables(0).Rows(i)(0))) Then
+
+                            ' shift finishes before the PP starts
+                            subTotalPenaltyRate(intEmployeeID, fnTotalMinutes(dtMainStart, dtFinishTime), 1, oledbConn)
+                            bIsMainStart = True
+                            Exit For
 
                         Else
                             'Starts outside PP and finishes within PP
@@ -1008,7 +1032,7 @@ Module REUtils
             ' Now let's deduct the break
             ' If there is no break or the shift is not longer than
             ' the break threshold we are done
-            If dclBreakSize = 0 Or (DateDiff(DateInterval.Minute, TimeValue(CStr(dtStartTime)), TimeValue(CStr(dtFinishTime))) - dclBreakHoursThreshold * 60) <= 0 Then
+            If dclBreakSize = 0 Or ((DateDiff(DateInterval.Minute, TimeValue(CStr(dtStartTime)), TimeValue(CStr(dtFinishTime))) + 1440) Mod 1440 - dclBreakHoursThreshold * 60) <= 0 Then
                 Exit Function
             End If
 
@@ -1021,6 +1045,7 @@ Module REUtils
 
             ' The following code is similar to the above cases but
             ' subtracts the minutes of the break
+            bIsMainStart = False
             If bIsPublicHoliday = True Then
 
                 ' Break minutes are subtracted by passing a negative count. For example, a
@@ -1114,8 +1139,7 @@ Module REUtils
 
                             End If
                         End If
-                    ElseIf TimeValue(CStr(dtFinishTime)) <> CDate("00:00") And _
-                                TimeValue(CStr(dsPenaltyPeriod.Tables(0).Rows(i)(1))) = CDate("00:00") Then
+                    ElseIf TimeValue(CStr(dsPenaltyPeriod.Tables(0).Rows(i)(1))) = CDate("00:00") Then
 
                         If TimeValue(CStr(dtMainStart)) >= TimeValue(CStr(dsPenaltyPeriod.Tables(0).Rows(i)(0))) Then
 
@@ -1124,6 +1148,13 @@ Module REUtils
 
                             bIsMainStart = True
 
+                        ElseIf TimeValue(CStr(dtFinishTime)) <> CDate("00:00") And _
+                                TimeValue(CStr(dtFinishTime)) <= TimeValue(CStr(dsPenaltyPeriod.Tables(0).Rows(i)(0))) Then
+
+                            ' break finishes before the PP starts
+                            subTotalPenaltyRate(intEmployeeID, fnTotalMinutes(dtMainStart, dtFinishTime) * -1, 1, oledbConn)
+                            bIsMainStart = True
+                            Exit For
                         Else
                             'Starts outside PP and finishes within PP
                             'Determine length of section b4 PP, apply normal rate.
@@ -1138,6 +1169,10 @@ Module REUtils
                 Next
             End If
 
+            ' Break minutes after the last period are normal time, as for the shift.
+            If bIsMainStart = False Then
+                subTotalPenaltyRate(intEmployeeID, fnTotalMinutes(dtMainStart, dtFinishTime) * -1, 1, oledbConn)
+            End If
 
         Catch ex As Exception
             MsgBox("Roster - calc cost : " & ex.Message, 16)

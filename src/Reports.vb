@@ -1103,7 +1103,7 @@ Public Class Reports
     ''' <summary>
     ''' Seeds tblEmployeePenaltyTotals, then for each shift looks up that roster type's penalty
     ''' periods for the day and the break rule for the employee's shift hours, and passes them to
-    ''' fnCalcPPCost. An empty week returns early and leaves the table as it was.
+    ''' fnCalcPPCost. An empty week empties the table, then returns.
     ''' </summary>
     Private Sub subBuildPPTotals(ByVal dsRoster As DataSet)
 
@@ -1113,10 +1113,6 @@ Public Class Reports
         Dim penaltyPeriodRate As Decimal
 
         Try
-
-            If dsRoster.Tables(0).Rows.Count = 0 Then
-                Exit Sub
-            End If
 
             ' The distinct rates decide which rows each employee is seeded with.
             strSQL = "SELECT Distinct [tblPenaltyPeriod].[PenaltyPeriodRate] FROM tblPenaltyPeriod " & _
@@ -1133,6 +1129,9 @@ Public Class Reports
             ' fnCalcPPCost.
             penaltyPeriodRate = REUtils.fnGetPenaltyPeriodRate(Me.OleDbConnection1)
             Call subInsertEmployeePenaltyTotals(ds, dsRoster, penaltyPeriodRate)
+            If dsRoster.Tables(0).Rows.Count = 0 Then
+                Exit Sub
+            End If
 
             ' DayofWeek uses DatePart with Sunday = 1, shifted back one day and taken Mod 7. This
             ' gives Monday 1, Saturday 6 and Sunday 0.

@@ -56,13 +56,13 @@ Partial Public Class Roster
             blnEligibleForBreak = dsEmployeeDetails.Tables(0).Rows(0).Item("EligibleforBreak")
 
             ' Item(4) is the RosterTypeID of the employee's group. DayofWeek is matched against
-            ' the weekday of the day before the roster date. With DatePart's default Sunday = 1, a
-            ' Monday roster looks up 1.
+            ' the weekday of the day before the roster date, taken Mod 7 as Setup stores it
+            ' (Sunday 0 to Saturday 6): a Monday roster looks up 1 and a Sunday roster 0.
             sSQL = "SELECT [tblPenaltyPeriod].[PenaltyPeriodStart], [tblPenaltyPeriod].[PenaltyPeriodEnd], [tblPenaltyPeriod].[PenaltyPeriodRate] " _
                    & "FROM [tblPenaltyPeriod] WHERE [tblPenaltyPeriod].[RosterTypeID] = " _
                    & dsEmployeeDetails.Tables(0).Rows(0).Item(4) _
                    & " AND [tblPenaltyPeriod].[DayofWeek] = " _
-                   & DatePart(DateInterval.Weekday, DateAdd(DateInterval.Day, -1, dtRosterDate)) _
+                   & DatePart(DateInterval.Weekday, DateAdd(DateInterval.Day, -1, dtRosterDate)) Mod 7 _
                    & " ORDER BY [tblPenaltyPeriod].[PenaltyPeriodStart] ASC "
 
             oledbCMD = oledbDA.SelectCommand.Connection.CreateCommand
@@ -125,8 +125,7 @@ Partial Public Class Roster
 
                 ' dtTempStartTime is the cursor for hours not yet costed. A finish of 00:00 means
                 ' the shift ends at midnight, and a period end of 00:00 means the period runs to
-                ' midnight. When both end at midnight, no branch matches and that row adds
-                ' nothing.
+                ' midnight.
                 For intRow = 0 To dsPenaltyPeriods.Tables(0).Rows.Count - 1
 
                     'penalty applies at end of interval. Eg if Start is 18:30 and End is 20:00,
@@ -177,7 +176,6 @@ Partial Public Class Roster
                             If TimeValue(dtTempStartTime) >= TimeValue(dsPenaltyPeriods.Tables(0).Rows(intRow).Item(0)) Then
                                 decTotalHourlyRate = decTotalHourlyRate + fnCalcCost2(dtTempStartTime, dsPenaltyPeriods.Tables(0).Rows(intRow).Item(1), dsPenaltyPeriods.Tables(0).Rows(intRow).Item(2) * dclHourlyRate)
                                 dtTempStartTime = dsPenaltyPeriods.Tables(0).Rows(intRow).Item(1)
-                                blnLoopDone = True
                             Else
                                 ' This shift runs to midnight and starts before this period: base
                                 ' hours up to the period start, then the full period at its rate.
@@ -189,13 +187,18 @@ Partial Public Class Roster
                             'cross midnight roster but dtStartTime >= end of penalty period
                         End If
 
-                    ElseIf (TimeValue(dtFinishTime) <> "00:00") And (TimeValue(dsPenaltyPeriods.Tables(0).Rows(intRow).Item(1)) = "00:00") Then
+                    ElseIf TimeValue(dsPenaltyPeriods.Tables(0).Rows(intRow).Item(1)) = "00:00" Then
                         'cross midnight penalty period
                         If TimeValue(dtTempStartTime) >= TimeValue(dsPenaltyPeriods.Tables(0).Rows(intRow).Item(0)) Then
-                            ' This period runs to midnight and the shift ends before midnight, so
-                            ' every remaining hour from the cursor on is in the period.
+                            ' This period runs to midnight, so every remaining hour from the
+                            ' cursor on is in the period.
                             decTotalHourlyRate = decTotalHourlyRate + fnCalcCost2(dtTempStartTime, dtFinishTime, dsPenaltyPeriods.Tables(0).Rows(intRow).Item(2) * dclHourlyRate)
                             blnLoopDone = True
+                        ElseIf (TimeValue(dtFinishTime) <> "00:00") And (TimeValue(dtFinishTime) <= TimeValue(dsPenaltyPeriods.Tables(0).Rows(intRow).Item(0))) Then
+                            'Roster ends before begin of penalty period - no penalty
+                            decTotalHourlyRate = decTotalHourlyRate + fnCalcCost2(dtTempStartTime, dtFinishTime, dclHourlyRate)
+                            blnLoopDone = True
+                            Exit For
                         Else
                             decTotalHourlyRate = decTotalHourlyRate + fnCalcCost2(dtTempStartTime, dsPenaltyPeriods.Tables(0).Rows(intRow).Item(0), dclHourlyRate)
                             decTotalHourlyRate = decTotalHourlyRate + fnCalcCost2(dsPenaltyPeriods.Tables(0).Rows(intRow).Item(0), dtFinishTime, dsPenaltyPeriods.Tables(0).Rows(intRow).Item(2) * dclHourlyRate)
@@ -225,10 +228,10 @@ Partial Public Class Roster
             fnCalcCost = decTotalHourlyRate
 
             ' now do break.
-            If decBreakSize = 0 Or DateDiff(Minute, TimeValue(dtStartTime), TimeValue(dtFinishTime)) - (dclPeriodCount * 60) <= 0 Then
+            If decBreakSize = 0 Or (DateDiff(Minute, TimeValue(dtStartTime), TimeValue(dtFinishTime)) + 1440) Mod 1440 - (dclPeriodCount * 60) <= 0 Then
                 ' This exits when shift minutes minus threshold minutes is 0 or less. Example:
-                ' threshold 5 on 09:00-14:00 gives 300 - 300 = 0, so there is no break. TimeValue
-                ' drops the date, so a shift ending at 00:00 gives negative minutes and no break.
+                ' threshold 5 on 09:00-14:00 gives 300 - 300 = 0, so there is no break. A shift
+                ' ending at 00:00 counts its minutes to midnight, as the time columns do.
                 Exit Function
             End If
 
@@ -241,6 +244,7 @@ Partial Public Class Roster
 
             ' The break is costed with the same public, base and penalty rules as the shift, so
             ' the deduction matches what those minutes were charged.
+            blnLoopDone = False
             If blnIsPublic Then
                 decCostInPenaltyPeriod = fnCalcCost2(dtTempStartTime, dtFinishTime, dblPenaltyPeriodRate * dclHourlyRate)
                 blnLoopDone = True
@@ -252,8 +256,6 @@ Partial Public Class Roster
             Else
 
                 ' This loop uses the same period walk as the shift, over the break window only.
-                ' There is no base-rate fallback after it, so break minutes past the last period
-                ' add nothing here.
                 For intRow = 0 To dsPenaltyPeriods.Tables(0).Rows.Count - 1
 
                     'penalty applies at end of interval. Eg if Start is 18:30 and End is 20:00,
@@ -304,7 +306,6 @@ Partial Public Class Roster
                             If TimeValue(dtTempStartTime) >= TimeValue(dsPenaltyPeriods.Tables(0).Rows(intRow).Item(0)) Then
                                 decCostInPenaltyPeriod = decCostInPenaltyPeriod + fnCalcCost2(dtTempStartTime, dsPenaltyPeriods.Tables(0).Rows(intRow).Item(1), dsPenaltyPeriods.Tables(0).Rows(intRow).Item(2) * dclHourlyRate)
                                 dtTempStartTime = dsPenaltyPeriods.Tables(0).Rows(intRow).Item(1)
-                                blnLoopDone = True
                             Else
                                 decCostInPenaltyPeriod = decCostInPenaltyPeriod + fnCalcCost2(dtTempStartTime, dsPenaltyPeriods.Tables(0).Rows(intRow).Item(0), dclHourlyRate)
                                 decCostInPenaltyPeriod = decCostInPenaltyPeriod + fnCalcCost2(dsPenaltyPeriods.Tables(0).Rows(intRow).Item(0), dsPenaltyPeriods.Tables(0).Rows(intRow).Item(1), dsPenaltyPeriods.Tables(0).Rows(intRow).Item(2) * dclHourlyRate)
@@ -314,11 +315,15 @@ Partial Public Class Roster
                             'cross midnight roster but dtStartTime >= end of penalty period
                         End If
 
-                    ElseIf (TimeValue(dtFinishTime) <> "00:00") And (TimeValue(dsPenaltyPeriods.Tables(0).Rows(intRow).Item(1)) = "00:00") Then
+                    ElseIf TimeValue(dsPenaltyPeriods.Tables(0).Rows(intRow).Item(1)) = "00:00" Then
                         'cross midnight penalty period
                         If TimeValue(dtTempStartTime) >= TimeValue(dsPenaltyPeriods.Tables(0).Rows(intRow).Item(0)) Then
                             decCostInPenaltyPeriod = decCostInPenaltyPeriod + fnCalcCost2(dtTempStartTime, dtFinishTime, dsPenaltyPeriods.Tables(0).Rows(intRow).Item(2) * dclHourlyRate)
                             blnLoopDone = True
+                        ElseIf (TimeValue(dtFinishTime) <> "00:00") And (TimeValue(dtFinishTime) <= TimeValue(dsPenaltyPeriods.Tables(0).Rows(intRow).Item(0))) Then
+                            decCostInPenaltyPeriod = decCostInPenaltyPeriod + fnCalcCost2(dtTempStartTime, dtFinishTime, dclHourlyRate)
+                            blnLoopDone = True
+                            Exit For
                         Else
                             decCostInPenaltyPeriod = decCostInPenaltyPeriod + fnCalcCost2(dtTempStartTime, dsPenaltyPeriods.Tables(0).Rows(intRow).Item(0), dclHourlyRate)
                             decCostInPenaltyPeriod = decCostInPenaltyPeriod + fnCalcCost2(dsPenaltyPeriods.Tables(0).Rows(intRow).Item(0), dtFinishTime, dsPenaltyPeriods.Tables(0).Rows(intRow).Item(2) * dclHourlyRate)
@@ -331,6 +336,11 @@ Partial Public Class Roster
 
                 Next
 
+            End If
+
+            ' Break minutes after the last period are at base rate, as for the shift.
+            If blnLoopDone = False Then
+                decCostInPenaltyPeriod = decCostInPenaltyPeriod + fnCalcCost2(dtTempStartTime, dtFinishTime, dclHourlyRate)
             End If
 
             ' The result is the shift cost less the cost of the break window.

@@ -45,10 +45,10 @@ Public Class ReportsTests
         Return Child(Of Reports)()
     End Function
 
-    ''' <summary>Picks a report in the tree and week 0, previews and prints; returns the rows shown, checking each was printed.</summary>
-    Private Function Run(Of T As CrystalDecisions.CrystalReports.Engine.ReportDocument)(ByVal form As Reports, ByVal report As Integer) As DataRow()
+    ''' <summary>Picks a report in the tree and a week, previews and prints; returns the rows shown, checking each was printed.</summary>
+    Private Function Run(Of T As CrystalDecisions.CrystalReports.Engine.ReportDocument)(ByVal form As Reports, ByVal report As Integer, Optional ByVal weekNo As Long = 0) As DataRow()
         form.tvReports.SelectedNode = form.tvReports.Nodes(0).Nodes(report)
-        form.cboWeekNo.SelectedValue = 0L
+        form.cboWeekNo.SelectedValue = weekNo
         Raise(form, "btnPrintPreview_Click")
         Raise(form, "btnPrintReport_Click")
         Dim shown() As DataRow = Assert.IsType(Of T)(form.crvReport.ReportSource).StandInData.Tables(0).Select()
@@ -96,10 +96,77 @@ Public Class ReportsTests
         Dim form As Reports = OpenReports()
         Raise(form, "btnPrintPreview_Click")
         Assert.True(Seen("Please select a report"))
-        form.tvReports.SelectedNode = form.tvReports.Nodes(0).Nodes(0)
-        form.cboWeekNo.SelectedValue = 2L
+        Run(Of rptEmployeePenaltyCost)(form, 2)
+        For Each report As Integer In {0, 2}
+            form.tvReports.SelectedNode = form.tvReports.Nodes(0).Nodes(report)
+            form.cboWeekNo.SelectedValue = 2L
+            Raise(form, "btnPrintPreview_Click")
+            Raise(Open(New frmMainMenu), "btnReports_Click")
+            form = Child(Of Reports)()
+        Next
+        form.tvReports.SelectedNode = form.tvReports.Nodes(0).Nodes(1)
+        form.cboAccrualMonths.SelectedValue = "202604"
         Raise(form, "btnPrintPreview_Click")
-        Assert.True(Seen("No data returned"))
+        Assert.Equal({"Please select a report from the list", "No data returned !", "No data returned !", "No data returned !"}, Messages)
+    End Sub
+
+    ''' <summary>
+    ''' Ann's shift on one day of week 2 (from Monday 16 March 2026) with a Retail penalty period for
+    ''' that day given as "start end rate"; returns the day's cost in the weekly analysis, then Ann's
+    ''' rows in the Employee Penalty Cost report as "rate hours total".
+    ''' </summary>
+    Private Function CostOfOneShift(ByVal day As Integer, ByVal shift As String, ByVal period As String) As String()
+        EnterRosters()
+        If period <> "" Then
+            Dim times() As String = period.Split(" "c)
+            Query(String.Format("INSERT INTO tblPenaltyPeriod (PenaltyPeriodStart, PenaltyPeriodEnd, PenaltyPeriodRate, RosterTypeID, DayofWeek) VALUES ('1899-12-30 {0}:00', '1899-12-30 {1}:00', {2}, 1, {3})", times(0), times(1), times(2), (day + 1) Mod 7))
+        End If
+        Dim shifts() As String = {"", "", "", "", "", "", ""}
+        shifts(day) = shift
+        Week(1, 2, 20, shifts)
+        File.Delete(Printer)
+        Raise(Open(New frmMainMenu), "btnReports_Click")
+        Dim form As Reports = Child(Of Reports)()
+        Dim cost As Decimal = Run(Of rptWeeklyCostAnalysis)(form, 0, 2).Single()("Day" & day + 1 & "TotalCost")
+        Return {Math.Round(cost, 2).ToString()}.Concat(Run(Of rptEmployeePenaltyCost)(form, 2, 2).Select(Function(r) String.Format("{0:0.##} {1:0.##} {2:0.##}", r("PenaltyRate"), r("PenaltyTotal"), r("Total")))).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub ReportsApplySundayPenaltyPeriods()
+        ' Sunday 09:00-17:00 doubled, less the break 14:00-14:30 at the same rate.
+        Assert.Equal({"300", "2 7.5 300"}, CostOfOneShift(6, "09:00-17:00", "09:00 17:00 2"))
+    End Sub
+
+    <Fact>
+    Public Sub ReportsPayAShiftEndingBeforeAPeriodToMidnightAtBase()
+        Assert.Equal({"150", "1 7.5 150"}, CostOfOneShift(0, "09:00-17:00", "18:00 00:00 1.25"))
+    End Sub
+
+    <Fact>
+    Public Sub ReportsPayAShiftToMidnightAtBaseAfterTheLastPeriod()
+        Assert.Equal({"65", "1 2 40", "1.25 1 25"}, CostOfOneShift(5, "21:00-00:00", "20:00 22:00 1.25"))
+    End Sub
+
+    <Fact>
+    Public Sub ReportsPayAShiftToMidnightInsideAPeriodToMidnightAtItsRate()
+        Assert.Equal({"225", "1.5 7.5 225"}, CostOfOneShift(5, "16:00-00:00", "12:00 00:00 1.5"))
+    End Sub
+
+    <Fact>
+    Public Sub ReportsTakeTheBreakOffAShiftEndingAtMidnight()
+        Assert.Equal({"130", "1 6.5 130"}, CostOfOneShift(4, "17:00-00:00", ""))
+    End Sub
+
+    <Fact>
+    Public Sub ReportsTakeOffABreakAfterTheLastPeriod()
+        ' Monday 06:00-07:00 base, 07:00-09:00 at 1.25, 09:00-14:00 base, less the break 11:00-11:30 at base.
+        Assert.Equal({"160", "1 5.5 110", "1.25 2 50"}, CostOfOneShift(0, "06:00-14:00", "07:00 09:00 1.25"))
+    End Sub
+
+    <Fact>
+    Public Sub ReportsCountAShiftEndingBeforeALaterPeriodOnce()
+        ' As on Monday, with Tuesday's 18:00-23:00 period after the shift.
+        Assert.Equal({"160", "1 5.5 110", "1.25 2 50"}, CostOfOneShift(1, "06:00-14:00", "07:00 09:00 1.25"))
     End Sub
 
     <Fact>
@@ -107,7 +174,9 @@ Public Class ReportsTests
         EnterRosters()
         Query("INSERT INTO tblPenaltyPeriod (PenaltyPeriodStart, PenaltyPeriodEnd, PenaltyPeriodRate, RosterTypeID, DayofWeek) VALUES " &
               "('1899-12-30 23:00:00', '1899-12-30 23:40:00', 1.5, 1, 6), ('1899-12-30 23:40:00', '1899-12-30 23:50:00', 2, 1, 6)")
-        Assert.Equal(366.67D, Math.Round(REUtils.fnCalcCost(1, 1, #6:00:00 AM#, #12:00:00 AM#, #3/7/2026#, 20, OpenConnection()), 2))
-        Assert.Equal(101.67D, Math.Round(REUtils.fnCalcCost(1, 1, #6:30:00 PM#, #11:45:00 PM#, #3/7/2026#, 20, OpenConnection()), 2))
+        ' 06:00-23:00 base 340, 23:00-23:40 at 1.5 20, 23:40-23:50 double 6.67, 23:50-24:00 base 3.33; less the break 11:00-11:30 at base.
+        Assert.Equal(360D, Math.Round(REUtils.fnCalcCost(1, 1, #6:00:00 AM#, #12:00:00 AM#, #3/7/2026#, 20, OpenConnection()), 2))
+        ' 113.33 less the break 23:30-24:00: 5 at 1.5, 6.67 double and 3.33 base.
+        Assert.Equal(98.33D, Math.Round(REUtils.fnCalcCost(1, 1, #6:30:00 PM#, #11:45:00 PM#, #3/7/2026#, 20, OpenConnection()), 2))
     End Sub
 End Class

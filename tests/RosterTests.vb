@@ -45,14 +45,6 @@ Public Class RosterTests
         form.dgRosterType(row, column) = time
     End Sub
 
-    ''' <summary>A mouse press and release on a grid cell, or on the row's header with column -1.</summary>
-    Private Shared Sub ClickGrid(ByVal grid As DataGrid, ByVal row As Integer, ByVal column As Integer)
-        Dim cell As Rectangle = grid.GetCellBounds(row, Math.Max(column, 0))
-        Dim x As Integer = If(column < 0, cell.X - 5, cell.X + 4)
-        [Call](grid, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, x, cell.Y + 4, 0))
-        [Call](grid, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, x, cell.Y + 4, 0))
-    End Sub
-
     Private Shared Function Shown(ByVal form As Roster) As DataView
         Return form.dgRosterType.DataSource
     End Function
@@ -268,8 +260,8 @@ Public Class RosterTests
               "(1, 3, '1899-12-30 18:00:00', '1899-12-30 20:00:00', 1.5), (1, 4, '1899-12-30 00:00:00', '1899-12-30 23:00:00', 3);" &
               "INSERT INTO tblPublicHoliday VALUES ('2026-03-05 00:00:00', 'Holiday')")
         Dim form As Roster = OpenRoster()
-        ' Monday to midnight: 17-20 base, 20-22 double, 22-24 base.
-        Assert.Equal(180D, form.fnCalcCost(1, 1, #5:00:00 PM#, #12:00:00 AM#, #3/2/2026#, 20))
+        ' Monday to midnight: 17-20 base, 20-22 double, 22-24 base, less the break 22:00-22:30 at base.
+        Assert.Equal(170D, form.fnCalcCost(1, 1, #5:00:00 PM#, #12:00:00 AM#, #3/2/2026#, 20))
         ' Tuesday's period runs to midnight: 20-22 base, 22-23 double.
         Assert.Equal(80D, form.fnCalcCost(1, 1, #8:00:00 PM#, #11:00:00 PM#, #3/3/2026#, 20))
         ' Wednesday 14-22: 4h base, 2h at 1.5, 2h base, less the break at 19:00-19:30 at 1.5.
@@ -283,8 +275,46 @@ Public Class RosterTests
         Query("INSERT INTO tblPenaltyPeriod (RosterTypeID, DayofWeek, PenaltyPeriodStart, PenaltyPeriodEnd, PenaltyPeriodRate) VALUES " &
               "(1, 5, '1899-12-30 23:00:00', '1899-12-30 23:40:00', 2), (1, 5, '1899-12-30 23:40:00', '1899-12-30 23:50:00', 3)")
         Dim form As Roster = OpenRoster()
-        ' 18:30-23:00 base 90, 23:00-23:40 double 26.67, 23:40-23:45 triple 5; less the break 23:30-24:00: 6.67 double and 10 triple.
-        Assert.Equal(105D, Math.Round(form.fnCalcCost(1, 1, #6:30:00 PM#, #11:45:00 PM#, #3/6/2026#, 20), 2))
+        ' 18:30-23:00 base 90, 23:00-23:40 double 26.67, 23:40-23:45 triple 5; less the break 23:30-24:00: 6.67 double, 10 triple and 3.33 base.
+        Assert.Equal(101.67D, Math.Round(form.fnCalcCost(1, 1, #6:30:00 PM#, #11:45:00 PM#, #3/6/2026#, 20), 2))
+    End Sub
+
+    ''' <summary>Adds a Retail penalty period: day (Sunday 0 to Saturday 6), start, end and rate.</summary>
+    Private Shared Sub Period(ByVal day As Integer, ByVal start As String, ByVal finish As String, ByVal rate As Decimal)
+        Query(String.Format("INSERT INTO tblPenaltyPeriod (RosterTypeID, DayofWeek, PenaltyPeriodStart, PenaltyPeriodEnd, PenaltyPeriodRate) VALUES (1, {0}, '1899-12-30 {1}:00', '1899-12-30 {2}:00', {3})", day, start, finish, rate))
+    End Sub
+
+    <Fact>
+    Public Sub SundayPenaltyPeriodsApply()
+        Period(0, "09:00", "17:00", 2)
+        ' Sunday 8 March at 30.00 doubled: 480, less the break 14:00-14:30 at the same rate.
+        Assert.Equal(450D, OpenRoster().fnCalcCost(1, 2, #9:00:00 AM#, #5:00:00 PM#, #3/8/2026#, 30))
+    End Sub
+
+    <Fact>
+    Public Sub AShiftEndingBeforeAPeriodToMidnightIsPaidAtBase()
+        Period(1, "18:00", "00:00", 1.25)
+        Assert.Equal(150D, OpenRoster().fnCalcCost(1, 1, #9:00:00 AM#, #5:00:00 PM#, #3/2/2026#, 20))
+    End Sub
+
+    <Fact>
+    Public Sub AShiftToMidnightStartingInTheLastPeriodIsPaidAtBaseAfterIt()
+        Period(6, "20:00", "22:00", 1.25)
+        ' Saturday 21:00-22:00 at 1.25 is 35.16, then 22:00-24:00 at base 56.26.
+        Assert.Equal(91.42D, Math.Round(OpenRoster().fnCalcCost(1, 1, #9:00:00 PM#, #12:00:00 AM#, #3/7/2026#, 28.13D), 2))
+    End Sub
+
+    <Fact>
+    Public Sub AShiftToMidnightInsideAPeriodToMidnightIsPaidAtItsRate()
+        Period(6, "12:00", "00:00", 1.5)
+        ' Saturday 16:00-24:00 at 30.00 is 240, less the break 21:00-21:30 at 30.00.
+        Assert.Equal(225D, OpenRoster().fnCalcCost(1, 1, #4:00:00 PM#, #12:00:00 AM#, #3/7/2026#, 20))
+    End Sub
+
+    <Fact>
+    Public Sub TheBreakComesOffAShiftEndingAtMidnight()
+        Dim form As Roster = OpenRoster()
+        Assert.Equal({130D, 390D}, {form.fnCalcCost(1, 1, #5:00:00 PM#, #12:00:00 AM#, #3/6/2026#, 20), CDec(form.fnCalcTime(1, #5:00:00 PM#, #12:00:00 AM#))})
     End Sub
 
     <Fact>

@@ -61,15 +61,6 @@ Public Class SetupTests
         rows.EndCurrentEdit()
     End Sub
 
-    ''' <summary>A mouse press and release on a grid's cell, or on its row header with column -1.</summary>
-    Private Shared Sub ClickGrid(ByVal grid As DataGrid, ByVal row As Integer, ByVal column As Integer)
-        ShowTab(grid.Parent)
-        Dim cell As Rectangle = grid.GetCellBounds(row, Math.Max(column, 0))
-        Dim x As Integer = If(column < 0, cell.X - 3, cell.X + 4)
-        [Call](grid, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, x, cell.Y + 4, 0))
-        [Call](grid, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, x, cell.Y + 4, 0))
-    End Sub
-
     <Fact>
     Public Sub OpenLoadsTheWorkplaceTheListsAndEveryGrid()
         Query("INSERT INTO tblRosterType (RosterType) VALUES ('Retail'); INSERT INTO tblEmploymentGroup (EmploymentGroup, RosterTypeID) VALUES ('Floor', 1);" &
@@ -431,6 +422,7 @@ Public Class SetupTests
               "INSERT INTO tblEmployeeCategory (EmploymentCategory, EmploymentGroupID) VALUES ('Junior', 2); INSERT INTO tblPublicHoliday VALUES ('2026-12-25 00:00:00', 'Christmas')")
         Dim setup As Admin = OpenSetup()
         FillWorkplace(setup)
+        ShowTab(setup.dgRosterTypes.Parent)
         setup.txtNewRosterType.Text = "Bar"
         Raise(setup, "btnAddRosterType_Click")
         ClickGrid(setup.dgRosterTypes, 1, -1)

@@ -50,6 +50,14 @@ Public MustInherit Class FormTest
         [Call](target, handler, target, If(e, EventArgs.Empty))
     End Sub
 
+    ''' <summary>A mouse press and release on a grid's cell, or on its row header with column -1.</summary>
+    Protected Shared Sub ClickGrid(ByVal grid As DataGrid, ByVal row As Integer, ByVal column As Integer)
+        Dim cell As Rectangle = grid.GetCellBounds(row, Math.Max(column, 0))
+        Dim x As Integer = If(column < 0, cell.X - 3, cell.X + 4)
+        [Call](grid, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, x, cell.Y + 4, 0))
+        [Call](grid, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, x, cell.Y + 4, 0))
+    End Sub
+
     Protected Shared Function Field(ByVal target As Object, ByVal name As String) As Object
         Return target.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(target)
     End Function
