@@ -33,6 +33,7 @@ Partial Public Class Admin
         Try
             ' For example, with group 3 the filter becomes "EmploymentGroupID = 3". Only that
             ' group's categories are shown, but the whole table is still sent on save.
+            ' The grid lets go of its rows while the filter changes them, as in subFillRosterTypeds.
             dgEmploymentCategories.DataSource = Nothing
             dvEmploymentCategories.RowFilter = "EmploymentGroupID = " & CStr(intCurrentEmploymentGroupID)
             With dgEmploymentCategories
@@ -113,6 +114,7 @@ Partial Public Class Admin
         Dim tcbEmploymentGroup As DataGridTextBoxColumn = New DataGridTextBoxColumn
 
         Try
+            ' The grid lets go of its rows while the filter changes them, as in subFillRosterTypeds.
             dgEmploymentGroups.DataSource = Nothing
             dvEmploymentGroups.RowFilter = "RosterTypeID = " & CStr(intCurrentRosterTypeID)
             With dgEmploymentGroups

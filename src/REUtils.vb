@@ -325,8 +325,8 @@ Module REUtils
 
             ' The DayofWeek matched above is the weekday of the day before dtRosterDate, with
             ' DatePart counting Sunday as 1, taken Mod 7 as Setup stores it (Sunday 0 to Saturday
-            ' 6). savefnCalcCost uses the roster date itself, so the
-            ' two read different tblPenaltyPeriod rows for the same date. The ORDER BY on
+            ' 6). savefnCalcCost uses the roster date itself, so the two read different
+            ' tblPenaltyPeriod rows for the same date. The ORDER BY on
             ' PenaltyPeriodStart is what lets the cursor loop walk the periods forward.
             oledbCMD = oledbDA.SelectCommand.Connection.CreateCommand
             oledbCMD.CommandText = strSQL
@@ -596,9 +596,8 @@ Module REUtils
             If dclBreakSize = 0 Or ((DateDiff(DateInterval.Minute, TimeValue(CStr(dtStartTime)), TimeValue(CStr(dtFinishTime))) + 1440) Mod 1440 - dclBreakHoursThreshold * 60) <= 0 Then
                 ' The break applies only when the shift runs longer than BreakHoursThreshold
                 ' hours, counting a 00:00 finish as midnight, so a shift of exactly the threshold
-                ' keeps its full cost. fnCalcCost
-                ' already holds the full shift cost, so leaving here returns it with no break
-                ' taken off.
+                ' keeps its full cost. fnCalcCost already holds the full shift cost, so leaving
+                ' here returns it with no break taken off.
                 Exit Function
             End If
 

@@ -32,6 +32,7 @@ Partial Public Class Roster
             Dim intWeekNo As Integer = intCurrentWeekNo
             ' Both values are integers, so no quoting is needed in the filter. Each call replaces
             ' the previous filter rather than adding to it.
+            ' The grid lets go of its rows while the filter changes them, as in subFillDataset.
             dgRosterType.DataSource = Nothing
             dvRoster.RowFilter = "WeekNo = " & intWeekNo & " AND RosterTypeID = " & intCurrentRosterTypeID
 
