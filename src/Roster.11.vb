@@ -210,6 +210,9 @@ Partial Public Class Roster
 
         Dim dtNewWeekStartDate As DateTime
 
+        ' The week on screen is saved before the weeks list is refilled, as the week buttons do.
+        subApplyChanges()
+
         ' On the first ever run, two weeks are created. One starts at the commencement date, and
         ' the next starts 7 days after it, because the MAX read below then returns the
         ' commencement date.

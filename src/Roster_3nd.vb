@@ -162,6 +162,9 @@ Partial Public Class Roster
         intKeepCurrentWeekNo = intCurrentWeekNo
         ' Rebinding the weeks combo can raise SelectedIndexChanged, which overwrites
         ' intCurrentWeekNo once the form is loaded; hence the save above and the restore below.
+        ' Mono's combo raises nothing while its list is refilled, so the week on screen is saved
+        ' here, as that handler would, before the refill rebuilds it.
+        Call subApplyChanges()
         Call subFillWeeks()
         ' Reset current week number
         intCurrentWeekNo = intKeepCurrentWeekNo

@@ -171,6 +171,7 @@ Public Class RosterTests
     Public Sub NewRosterAndFromLatestWeekAddTheNextWeek()
         Dim form As Roster = OpenRoster()
         Dim week As String = "SELECT Count(*), Min(RosterDate), Max(StartTime) FROM tblRoster WHERE WeekNo = "
+        Enter(form, 0, 2, #8:00:00 AM#)
         Raise(form, "btnNewRoster_Click")
         Assert.Equal({"21", "2026-03-09 00:00:00", "1899-12-30 00:00:00"}, Read(week & "2").Rows(0).ItemArray.Select(Function(v) CStr(v)))
         Enter(form, 0, 2, #9:00:00 AM#)
@@ -178,6 +179,10 @@ Public Class RosterTests
         Raise(form, "btnRosterFromLastWeek_Click")
         Assert.Equal({"21", "2026-03-16 00:00:00", "1899-12-30 09:00:00"}, Read(week & "3").Rows(0).ItemArray.Select(Function(v) CStr(v)))
         Assert.Equal({"16/3", "9"}, {form.lblday1Date.Text, CStr(CDate(Shown(form)(0)("Day1StartTime")).Hour)})
+        Enter(form, 1, 2, #10:00:00 AM#)
+        Raise(form, "btnRosterFromLastWeek_Click")
+        ' The times typed on screen are saved to their week, each before the weeks are refilled.
+        Assert.Equal({"1899-12-30 08:00:00", "1899-12-30 10:00:00"}, {CStr(Read(week & "1").Rows(0)(2)), CStr(Read(week & "3").Rows(0)(2))})
     End Sub
 
     <Fact>
