@@ -498,7 +498,7 @@ Module REUtils
                     ElseIf TimeValue(CStr(dtFinishTime)) = CDate("00:00") And _
                                 TimeValue(CStr(dsPenaltyPeriodData.Tables(0).Rows(i)(1))) <> CDate("00:00") Then
 
-                        If dtMainStart < dsPenaltyPeriodData.Tables(0).Rows(i)(1) Then
+                        If TimeValue(CStr(dtMainStart)) < TimeValue(CStr(dsPenaltyPeriodData.Tables(0).Rows(i)(1))) Then
                             If TimeValue(CStr(dtMainStart)) >= TimeValue(CStr(dsPenaltyPeriodData.Tables(0).Rows(i)(0))) Then
 
 
@@ -962,7 +962,7 @@ Module REUtils
                     ElseIf TimeValue(CStr(dtFinishTime)) = CDate("00:00") And _
                                 TimeValue(CStr(dsPenaltyPeriod.Tables(0).Rows(i)(1))) <> CDate("00:00") Then
 
-                        If dtMainStart < TimeValue(CStr(dsPenaltyPeriod.Tables(0).Rows(i)(1))) Then
+                        If TimeValue(CStr(dtMainStart)) < TimeValue(CStr(dsPenaltyPeriod.Tables(0).Rows(i)(1))) Then
                             If TimeValue(CStr(dtMainStart)) >= TimeValue(CStr(dsPenaltyPeriod.Tables(0).Rows(i)(0))) Then
 
                                 'start falls within PP, rate until the end of the PP

@@ -171,7 +171,7 @@ Partial Public Class Roster
 
                     ElseIf (TimeValue(dtFinishTime) = "00:00") And (TimeValue(dsPenaltyPeriods.Tables(0).Rows(intRow).Item(1)) <> "00:00") Then
                         'cross midnight roster - allow up to 23:59 only
-                        If dtTempStartTime < TimeValue(dsPenaltyPeriods.Tables(0).Rows(intRow).Item(1)) Then
+                        If TimeValue(dtTempStartTime) < TimeValue(dsPenaltyPeriods.Tables(0).Rows(intRow).Item(1)) Then
                             'cross midnight roster but dtStartTime < end of penalty period
                             If TimeValue(dtTempStartTime) >= TimeValue(dsPenaltyPeriods.Tables(0).Rows(intRow).Item(0)) Then
                                 decTotalHourlyRate = decTotalHourlyRate + fnCalcCost2(dtTempStartTime, dsPenaltyPeriods.Tables(0).Rows(intRow).Item(1), dsPenaltyPeriods.Tables(0).Rows(intRow).Item(2) * dclHourlyRate)

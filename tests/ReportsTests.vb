@@ -111,16 +111,16 @@ Public Class ReportsTests
     End Sub
 
     ''' <summary>
-    ''' Ann's shift on one day of week 2 (from Monday 16 March 2026) with a Retail penalty period for
+    ''' Ann's shift on one day of week 2 (from Monday 16 March 2026) with Retail penalty periods for
     ''' that day given as "start end rate"; returns the day's cost in the weekly analysis, then Ann's
     ''' rows in the Employee Penalty Cost report as "rate hours total".
     ''' </summary>
-    Private Function CostOfOneShift(ByVal day As Integer, ByVal shift As String, ByVal period As String) As String()
+    Private Function CostOfOneShift(ByVal day As Integer, ByVal shift As String, ByVal ParamArray periods() As String) As String()
         EnterRosters()
-        If period <> "" Then
+        For Each period As String In periods
             Dim times() As String = period.Split(" "c)
             Query(String.Format("INSERT INTO tblPenaltyPeriod (PenaltyPeriodStart, PenaltyPeriodEnd, PenaltyPeriodRate, RosterTypeID, DayofWeek) VALUES ('1899-12-30 {0}:00', '1899-12-30 {1}:00', {2}, 1, {3})", times(0), times(1), times(2), (day + 1) Mod 7))
-        End If
+        Next
         Dim shifts() As String = {"", "", "", "", "", "", ""}
         shifts(day) = shift
         Week(1, 2, 20, shifts)
@@ -154,7 +154,7 @@ Public Class ReportsTests
 
     <Fact>
     Public Sub ReportsTakeTheBreakOffAShiftEndingAtMidnight()
-        Assert.Equal({"130", "1 6.5 130"}, CostOfOneShift(4, "17:00-00:00", ""))
+        Assert.Equal({"130", "1 6.5 130"}, CostOfOneShift(4, "17:00-00:00"))
     End Sub
 
     <Fact>
@@ -167,6 +167,18 @@ Public Class ReportsTests
     Public Sub ReportsCountAShiftEndingBeforeALaterPeriodOnce()
         ' As on Monday, with Tuesday's 18:00-23:00 period after the shift.
         Assert.Equal({"160", "1 5.5 110", "1.25 2 50"}, CostOfOneShift(1, "06:00-14:00", "07:00 09:00 1.25"))
+    End Sub
+
+    <Fact>
+    Public Sub ReportsDoNotChargeAShiftToMidnightForAPeriodEndedBeforeIt()
+        ' Saturday 20:00-24:00 x1.5 at 20.00.
+        Assert.Equal({"120", "1.5 4 120"}, CostOfOneShift(5, "20:00-00:00", "06:00 08:00 1.25", "12:00 00:00 1.5"))
+    End Sub
+
+    <Fact>
+    Public Sub ReportsPayAShiftToMidnightForASecondPeriodEndingBeforeMidnight()
+        ' Wednesday 15:00-16:00 x1.25, 16:00-19:00 and 22:00-24:00 base, 19:00-22:00 x1.5 less the break 20:00-20:30.
+        Assert.Equal({"200", "1 5 100", "1.25 1 25", "1.5 2.5 75"}, CostOfOneShift(2, "15:00-00:00", "14:00 16:00 1.25", "19:00 22:00 1.5"))
     End Sub
 
     <Fact>

@@ -317,6 +317,23 @@ Public Class RosterTests
     End Sub
 
     <Fact>
+    Public Sub AShiftToMidnightIsNotChargedForAPeriodEndedBeforeIt()
+        Period(6, "06:00", "08:00", 1.25)
+        Period(6, "12:00", "00:00", 1.5)
+        ' Saturday 20:00-24:00 at 18.75 x1.5.
+        Assert.Equal(112.5D, OpenRoster().fnCalcCost(1, 1, #8:00:00 PM#, #12:00:00 AM#, #3/7/2026#, 18.75D))
+    End Sub
+
+    <Fact>
+    Public Sub AShiftToMidnightPaysASecondPeriodEndingBeforeMidnight()
+        Period(2, "14:00", "16:00", 1.25)
+        Period(2, "19:00", "22:00", 1.5)
+        Query("UPDATE tblShiftHours SET BreakHoursThreshold = 4, BreakSize = 0.25")
+        ' Tuesday 15:00-24:00 at 24.00: 30 at x1.25, 120 base, 108 at x1.5, less the break 19:00-19:15 at x1.5.
+        Assert.Equal(249D, OpenRoster().fnCalcCost(1, 1, #3:00:00 PM#, #12:00:00 AM#, #3/3/2026#, 24))
+    End Sub
+
+    <Fact>
     Public Sub TheBreakComesOffAShiftEndingAtMidnight()
         Dim form As Roster = OpenRoster()
         Assert.Equal({130D, 390D}, {form.fnCalcCost(1, 1, #5:00:00 PM#, #12:00:00 AM#, #3/6/2026#, 20), CDec(form.fnCalcTime(1, #5:00:00 PM#, #12:00:00 AM#))})
