@@ -175,9 +175,9 @@ Partial Public Class Roster
 
     ''' <summary>
     ''' WeekStartDate is the base date plus intIncrement days. AccrualMonth is the four-digit year
-    ''' followed by the zero-padded month of base plus intIncrement plus 7, so month 3 gives "03".
-    ''' AccrualMonthDesc always uses base plus 13 days, whatever intIncrement is. With an increment
-    ''' of 7, the week starts on day 7 and AccrualMonth comes from day 14.
+    ''' followed by the zero-padded month of base plus intIncrement plus 7, so month 3 gives "03",
+    ''' and AccrualMonthDesc names the month of that same day. With an increment of 7, the week
+    ''' starts on day 7 and both come from day 14.
     ''' </summary>
     Sub subInsertNewWeekNo(ByVal dtNewWeekDate As DateTime, ByVal intIncrement As Int32)
         'Insert a new record into [tblWeekNo] with WeekStartDate = given start date + intIncrement days
@@ -189,8 +189,8 @@ Partial Public Class Roster
                     fnMediumDate(CStr(DateAdd(DateInterval.Day, intIncrement, dtNewWeekDate))) & _
                     ", '" & CStr(Year(DateAdd(DateInterval.Day, intIncrement + 7, dtNewWeekDate))) & _
                     Format(Month(DateAdd(DateInterval.Day, intIncrement + 7, dtNewWeekDate)), "00") & _
-                    "', '" & MonthName(Month(DateAdd(DateInterval.Day, 13, dtNewWeekDate)), False) & " " & _
-                    CStr(Year(DateAdd(DateInterval.Day, 13, dtNewWeekDate))) & "')"
+                    "', '" & MonthName(Month(DateAdd(DateInterval.Day, intIncrement + 7, dtNewWeekDate)), False) & " " & _
+                    CStr(Year(DateAdd(DateInterval.Day, intIncrement + 7, dtNewWeekDate))) & "')"
 
         oledbCMD = oledbDA.SelectCommand.Connection.CreateCommand
         oledbCMD.CommandText = strSQLCmd

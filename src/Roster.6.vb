@@ -407,6 +407,8 @@ decTotalCost & " )"
 
         Try
 
+            ' The grid lets go of its rows while they are refilled (subPopulateWeeklyTotalsGrid binds it again).
+            dgWeeklyTotals.DataSource = Nothing
             dsWeeklyTotals.Clear()
 
             ' Set SQL string to pick all records on the tblRoster table

@@ -162,9 +162,6 @@ Partial Public Class Roster
         intKeepCurrentWeekNo = intCurrentWeekNo
         ' Rebinding the weeks combo can raise SelectedIndexChanged, which overwrites
         ' intCurrentWeekNo once the form is loaded; hence the save above and the restore below.
-        ' Mono's combo raises nothing while its list is refilled, so the week on screen is saved
-        ' here, as that handler would, before the refill rebuilds it.
-        Call subApplyChanges()
         Call subFillWeeks()
         ' Reset current week number
         intCurrentWeekNo = intKeepCurrentWeekNo
@@ -632,6 +629,8 @@ Partial Public Class Roster
         'Purpose: Create Default Roster from previous Week
         'Date:    12 Oct 2010
 
+        ' The week on screen is saved first, so that the copy holds what the user sees.
+        subApplyChanges()
         subCreateRosterFromLastWeek()
 
     End Sub

@@ -91,6 +91,24 @@ Public Class RosterTests
     End Sub
 
     <Fact>
+    Public Sub TheWeeklyTotalsShowFromTheFirstRosterTypeClick()
+        Dim form As Roster = OpenRoster()
+        form.tvRosterTypes.SelectedNode = form.tvRosterTypes.Nodes(0).Nodes(0)
+        Assert.Equal(2, form.dgWeeklyTotals.VisibleRowCount)
+    End Sub
+
+    <Fact>
+    Public Sub TheWeeklyTotalsShowEachRosterTypesCostToTheCent()
+        Dim form As Roster = OpenRoster()
+        form.tvRosterTypes.SelectedNode = form.tvRosterTypes.Nodes(0).Nodes(1)
+        Enter(form, 0, 2, #9:00:00 AM#)
+        Enter(form, 0, 3, #9:30:00 AM#)
+        ' Retail's sum of 0 comes first; Cat works half an hour for Warehouse at 25.00.
+        form.tvRosterTypes.SelectedNode = form.tvRosterTypes.Nodes(0).Nodes(0)
+        Assert.Equal({"Retail 0", "Warehouse 12.5"}, Enumerable.Range(0, 2).Select(Function(r) form.dgWeeklyTotals(r, 0) & " " & form.dgWeeklyTotals(r, 2)))
+    End Sub
+
+    <Fact>
     Public Sub TimesAreTypedAsHoursAndMinutesAndBadOnesRefused()
         Dim form As Roster = OpenRoster()
         form.dgRosterType.CurrentCell = New DataGridCell(0, 2)
@@ -181,8 +199,17 @@ Public Class RosterTests
         Assert.Equal({"16/3", "9"}, {form.lblday1Date.Text, CStr(CDate(Shown(form)(0)("Day1StartTime")).Hour)})
         Enter(form, 1, 2, #10:00:00 AM#)
         Raise(form, "btnRosterFromLastWeek_Click")
-        ' The times typed on screen are saved to their week, each before the weeks are refilled.
-        Assert.Equal({"1899-12-30 08:00:00", "1899-12-30 10:00:00"}, {CStr(Read(week & "1").Rows(0)(2)), CStr(Read(week & "3").Rows(0)(2))})
+        ' The times typed on screen are saved to their week before the weeks are refilled, and From Latest copies them.
+        Assert.Equal({"1899-12-30 08:00:00", "1899-12-30 10:00:00", "1899-12-30 10:00:00"}, {"1", "3", "4"}.Select(Function(n) CStr(Read(week & n).Rows(0)(2))))
+    End Sub
+
+    <Fact>
+    Public Sub ANewWeeksAccrualMonthIsListedUnderItsOwnName()
+        Query("UPDATE tblWorkplace SET RosterCommencementDate = '2026-05-18 00:00:00'")
+        Raise(OpenRoster(), "btnNewRoster_Click")
+        ' The week from 25 May accrues to June, the month of 1 June.
+        Raise(Open(New frmMainMenu), "btnReports_Click")
+        Assert.Equal({"June 2026", "May 2026"}, Child(Of Reports)().cboAccrualMonths.Items.Cast(Of DataRowView).Select(Function(r) r("AccrualMonthDesc")))
     End Sub
 
     <Fact>

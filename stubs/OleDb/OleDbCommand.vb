@@ -369,8 +369,15 @@ Namespace Global.System.Data.OleDb
             Return New DbEnumerator(Me)
         End Function
 
+        ''' <summary>
+        ''' SQLite types a column with no declared type (an expression such as Sum(...)) by the row
+        ''' read first, so a first sum of 0 would type it Int64 and round the rest. Such a column
+        ''' that holds numbers is read as Decimal, as Jet reads a sum of Currency.
+        ''' </summary>
         Public Overrides Function GetFieldType(ByVal ordinal As Integer) As Type
-            Return mInner.GetFieldType(ordinal)
+            Dim type As Type = mInner.GetFieldType(ordinal)
+            If mInner.GetDataTypeName(ordinal) = "" AndAlso (type Is GetType(Long) OrElse type Is GetType(Double)) Then Return GetType(Decimal)
+            Return type
         End Function
 
         Public Overrides Function GetFloat(ByVal ordinal As Integer) As Single
