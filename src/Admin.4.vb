@@ -69,6 +69,11 @@ Partial Public Class Admin
             AddHandler Me.dsRosterType.Tables(0).RowDeleted, AddressOf Me.subKeepDeletedRow
             AddHandler Me.dsEmploymentGroups.Tables(0).RowDeleted, AddressOf Me.subKeepDeletedRow
             AddHandler Me.dsEmploymentCategories.Tables(0).RowDeleted, AddressOf Me.subKeepDeletedRow
+            ' move each grid off a deleted row
+            AddHandler Me.dsRosterType.Tables(0).RowDeleted, Sub() subRebindAfterDelete(dgRosterTypes)
+            AddHandler Me.dsEmploymentGroups.Tables(0).RowDeleted, Sub() subRebindAfterDelete(dgEmploymentGroups)
+            AddHandler Me.dsEmploymentCategories.Tables(0).RowDeleted, Sub() subRebindAfterDelete(dgEmploymentCategories)
+            AddHandler Me.dsPublicHolidays.Tables(0).RowDeleted, Sub() subRebindAfterDelete(dgPublicHolidays)
             ' handle all key presses
             AddHandler txtNewStartTime.KeyPress, AddressOf TimeKeyPress
             AddHandler txtNewStartTime.TextChanged, AddressOf TimeTextChanged

@@ -549,4 +549,14 @@ Partial Public Class Admin
             e.Row.RejectChanges()
         End If
     End Sub
+
+    ''' <summary>
+    ''' Mono's DataGrid keeps a deleted last row as its current row, and its next click then throws.
+    ''' Bound again, it stands on a row that is there, as .NET's grid moves off the removed row.
+    ''' </summary>
+    Private Sub subRebindAfterDelete(ByVal grid As DataGrid)
+        Dim objSource As Object = grid.DataSource
+        grid.DataSource = Nothing
+        grid.DataSource = objSource
+    End Sub
 End Class

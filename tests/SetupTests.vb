@@ -368,6 +368,40 @@ Public Class SetupTests
     End Sub
 
     <Fact>
+    Public Sub ACategoryEditedAndOneDeletedAreSavedWithAGroupRename()
+        Query("INSERT INTO tblRosterType (RosterType) VALUES ('Retail'); INSERT INTO tblEmploymentGroup (EmploymentGroup, RosterTypeID) VALUES ('Floor', 1);" &
+              "INSERT INTO tblEmployeeCategory (EmploymentCategory, UnloadedHourlyRate, EmploymentGroupID, [Order]) VALUES ('Junior', 20, 1, 1), ('Senior', 24.1, 1, 2)")
+        Dim setup As Admin = OpenSetup()
+        FillWorkplace(setup)
+        DoubleClick(setup, setup.dgRosterTypes, 0)
+        DoubleClick(setup, setup.dgEmploymentGroups, 0)
+        Edit(setup.dgEmploymentCategories, 1, 1, 24.5D)
+        Answer("Yes")
+        DeleteRow(setup.dgEmploymentCategories, 0)
+        Edit(setup.dgEmploymentGroups, 0, 0, "Sales Floor")
+        Raise(setup, "btnUpdate_Click")
+        Assert.Equal("Senior 24.5 Sales Floor", Read(setup, "SELECT EmploymentCategory, UnloadedHourlyRate, EmploymentGroup FROM tblEmployeeCategory INNER JOIN tblEmploymentGroup USING (EmploymentGroupID)"))
+    End Sub
+
+    <Fact>
+    Public Sub EachGridTakesClicksAfterItsLastRowIsDeleted()
+        Query("INSERT INTO tblRosterType (RosterType) VALUES ('Kitchen'), ('Retail'); INSERT INTO tblEmploymentGroup (EmploymentGroup, RosterTypeID) VALUES ('Chefs', 1), ('Cooks', 1);" &
+              "INSERT INTO tblEmployeeCategory (EmploymentCategory, EmploymentGroupID) VALUES ('Junior', 1), ('Senior', 1);" &
+              "INSERT INTO tblPublicHoliday VALUES ('2026-12-25 00:00:00', 'Christmas'), ('2026-12-26 00:00:00', 'Boxing Day')")
+        Dim setup As Admin = OpenSetup()
+        FillWorkplace(setup)
+        DoubleClick(setup, setup.dgRosterTypes, 0)
+        DoubleClick(setup, setup.dgEmploymentGroups, 0)
+        For Each grid As DataGrid In {setup.dgRosterTypes, setup.dgEmploymentGroups, setup.dgEmploymentCategories, setup.dgPublicHolidays}
+            Answer("Yes")
+            DeleteRow(grid, 1)
+            ClickGrid(grid, 0, 0)
+        Next
+        Raise(setup, "btnUpdate_Click")
+        Assert.Equal("Kitchen,Chefs,Junior,Christmas", Read(setup, "SELECT RosterType FROM tblRosterType UNION ALL SELECT EmploymentGroup FROM tblEmploymentGroup UNION ALL SELECT EmploymentCategory FROM tblEmployeeCategory UNION ALL SELECT PublicHolidayName FROM tblPublicHoliday"))
+    End Sub
+
+    <Fact>
     Public Sub DefaultsLoadedBeforeAnUpdateAreNotLoadedAgain()
         Dim setup As Admin = OpenSetup()
         FillWorkplace(setup)

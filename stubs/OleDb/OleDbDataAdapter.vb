@@ -77,10 +77,14 @@ Namespace Global.System.Data.OleDb
     Public NotInheritable Class OleDbCommandBuilder
         Inherits DbCommandBuilder
 
+        ''' <summary>Quotes names as Jet does, so that a column such as Order can be written.</summary>
         Public Sub New()
+            QuotePrefix = "["
+            QuoteSuffix = "]"
         End Sub
 
         Public Sub New(ByVal adapter As OleDbDataAdapter)
+            Me.New()
             DataAdapter = adapter
         End Sub
 
