@@ -206,14 +206,13 @@ Public Class EmployeeTests
 
     <Fact>
     Public Sub PrintShowsTheListInTheReportViewerAndPrintsIt()
-        Dim printer As String = Path.Combine(Path.GetTempPath(), "TalneVel-printer.txt")
-        File.Delete(printer)
+        File.Delete(Printer)
         Dim s As Search = OpenSearch()
         Raise(s, "btnPrint_Click")
         Assert.IsType(Of rptEmployeeList)(s.crvReport.ReportSource)
         Dim shown As DataTable = s.crvReport.Controls.OfType(Of DataGridView).Single().DataSource
         Assert.Equal({"Ann Lee", "Bob Smith"}, shown.Rows.Cast(Of DataRow).Select(Function(r) r("Name")))
-        Dim printed As String = File.ReadAllText(printer)
+        Dim printed As String = File.ReadAllText(Printer)
         Assert.Contains("Report: rptEmployeeList.rpt", printed)
         Assert.Contains("1" & vbTab & "Bob Smith" & vbTab & "Retail" & vbTab & "Sales" & vbTab & "Junior" & vbTab & "Unloaded", printed)
         Assert.Empty(Messages)

@@ -12,8 +12,6 @@ Imports System.IO
 Public Class ReportsTests
     Inherits FormTest
 
-    Private Shared ReadOnly Printer As String = Path.Combine(Path.GetTempPath(), "TalneVel-printer.txt")
-
     Private Shared Sub EnterRosters()
         Query("UPDATE tblWorkplace SET PublicHolidayPenaltyRate = 2.5; INSERT INTO tblRosterType VALUES (1, 'Retail');" &
               "INSERT INTO tblEmploymentGroup VALUES (1, 'Sales Floor', 1); INSERT INTO tblEmployeeCategory (EmploymentCategoryID, EmploymentGroupID) VALUES (1, 1);" &

@@ -227,13 +227,12 @@ Public Class RosterTests
 
     <Fact>
     Public Sub PrintAndRefreshTakeTheWeekOnScreen()
-        Dim printer As String = Path.Combine(Path.GetTempPath(), "TalneVel-printer.txt")
-        File.Delete(printer)
+        File.Delete(Printer)
         Dim form As Roster = OpenRoster()
         Raise(form, "btnNewRoster_Click")
         Raise(form, "btnLeftOne_Click")
         Raise(form, "btnPrintRoster_Click")
-        Assert.Contains("3/2/2026 12:00:00 AM" & vbTab & "Retail" & vbTab & "Ann", File.ReadAllText(printer))
+        Assert.Contains("3/2/2026 12:00:00 AM" & vbTab & "Retail" & vbTab & "Ann", File.ReadAllText(Printer))
         Raise(form, "btnRefresh_Click")
         Assert.Equal({"2/3", "2/3"}, {form.lblday1Date.Text, CDate(Shown(form)(0)("WeekStartDate")).ToString("d/M")})
     End Sub
@@ -264,13 +263,12 @@ Public Class RosterTests
 
     <Fact>
     Public Sub PrintSendsTheWeekToTheViewerAndPrinter()
-        Dim printer As String = Path.Combine(Path.GetTempPath(), "TalneVel-printer.txt")
-        File.Delete(printer)
+        File.Delete(Printer)
         Dim form As Roster = OpenRoster()
         Enter(form, 1, 2, #9:00:00 AM#)
         Raise(form, "btnPrintRoster_Click")
         Assert.IsType(Of rptWeeklyRoster)(form.crvReport.ReportSource)
-        Dim printed As String = File.ReadAllText(printer)
+        Dim printed As String = File.ReadAllText(Printer)
         Assert.Contains("rptWeeklyRoster", printed)
         Assert.Contains("Retail" & vbTab & "Bob" & vbTab & "12/30/1899 9:00:00 AM", printed)
     End Sub

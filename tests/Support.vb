@@ -15,6 +15,8 @@ Public MustInherit Class FormTest
     Protected ReadOnly MainWindow As New Form With {.IsMdiContainer = True, .Width = 1024, .Height = 768}
     Private ReadOnly mAnswers As New Queue(Of String)
     Private WithEvents mTimer As New Timer With {.Interval = 20}
+    ''' <summary>The file that the stand-in printer appends each print to.</summary>
+    Protected Shared ReadOnly Printer As String = Path.Combine(Path.GetTempPath(), "TalneVel-printer.txt")
 
     Protected Sub New()
         For Each suffix As String In New String() {"", "-wal", "-shm"}
