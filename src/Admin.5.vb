@@ -35,6 +35,9 @@ Partial Public Class Admin
             ' group's categories are shown, but the whole table is still sent on save.
             ' The grid lets go of its rows while the filter changes them, as in subFillRosterTypeds.
             dgEmploymentCategories.DataSource = Nothing
+            ' Bound again, Mono's grid stands on the first row; its binding is put there too, so the
+            ' edit of a row is ended when the user leaves it (see subRebindAfterDelete).
+            dgEmploymentCategories.BindingContext(dvEmploymentCategories).Position = 0
             dvEmploymentCategories.RowFilter = "EmploymentGroupID = " & CStr(intCurrentEmploymentGroupID)
             With dgEmploymentCategories
                 .Width = 370
@@ -116,6 +119,7 @@ Partial Public Class Admin
         Try
             ' The grid lets go of its rows while the filter changes them, as in subFillRosterTypeds.
             dgEmploymentGroups.DataSource = Nothing
+            dgEmploymentGroups.BindingContext(dvEmploymentGroups).Position = 0
             dvEmploymentGroups.RowFilter = "RosterTypeID = " & CStr(intCurrentRosterTypeID)
             With dgEmploymentGroups
                 .DataSource = dvEmploymentGroups

@@ -553,10 +553,13 @@ Partial Public Class Admin
     ''' <summary>
     ''' Mono's DataGrid keeps a deleted last row as its current row, and its next click then throws.
     ''' Bound again, it stands on a row that is there, as .NET's grid moves off the removed row.
+    ''' Mono's grid then stands on the first row while its binding keeps its own: the binding is
+    ''' put on the first row too, or an edit made there would end on another row and not be saved.
     ''' </summary>
     Private Sub subRebindAfterDelete(ByVal grid As DataGrid)
         Dim objSource As Object = grid.DataSource
         grid.DataSource = Nothing
+        grid.BindingContext(objSource).Position = 0
         grid.DataSource = objSource
     End Sub
 End Class

@@ -402,6 +402,26 @@ Public Class SetupTests
     End Sub
 
     <Fact>
+    Public Sub AGroupRenamedOnTheFirstRowIsSavedAfterAnotherRosterTypesSecondGroupWasChosen()
+        Query("INSERT INTO tblRosterType (RosterType) VALUES ('Night Fill'), ('Weekend');" &
+              "INSERT INTO tblEmploymentGroup (EmploymentGroup, RosterTypeID) VALUES ('Dock Crew', 1), ('Shelf Stackers', 1), ('Cashiers', 2), ('Greeters', 2)")
+        Dim setup As Admin = OpenSetup()
+        FillWorkplace(setup)
+        DoubleClick(setup, setup.dgRosterTypes, 0)
+        DoubleClick(setup, setup.dgEmploymentGroups, 1)
+        DoubleClick(setup, setup.dgRosterTypes, 1)
+        [Call](setup.dgEmploymentGroups, "OnEnter", EventArgs.Empty)
+        ClickGrid(setup.dgEmploymentGroups, 0, 0)
+        Dim box As TextBox = CType(setup.dgEmploymentGroups.TableStyles(0).GridColumnStyles(0), DataGridTextBoxColumn).TextBox
+        [Call](box, "OnKeyPress", New KeyPressEventArgs("C"c))
+        box.Text = "Checkouts"
+        [Call](setup.dgEmploymentGroups, "ProcessDialogKey", Keys.Enter)
+        DoubleClick(setup, setup.dgRosterTypes, 0)
+        Raise(setup, "btnUpdate_Click")
+        Assert.Equal("Dock Crew,Shelf Stackers,Checkouts,Greeters", Read(setup, "SELECT EmploymentGroup FROM tblEmploymentGroup"))
+    End Sub
+
+    <Fact>
     Public Sub DefaultsLoadedBeforeAnUpdateAreNotLoadedAgain()
         Dim setup As Admin = OpenSetup()
         FillWorkplace(setup)
