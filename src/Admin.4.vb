@@ -100,7 +100,7 @@ Partial Public Class Admin
 
         Try
             'Checks if cursor is in position on 2 and ":" is not inputted
-            If CType(sender, TextBox).SelectionStart = 2 And InStr((CType(sender, TextBox).SelectionStart), ":") = 0 Then
+            If CType(sender, TextBox).SelectionStart = 2 And InStr(CType(sender, TextBox).Text, ":") = 0 Then
 
                 'Append text with ":"
                 CType(sender, TextBox).Text = CType(sender, TextBox).Text & ":"

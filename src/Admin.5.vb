@@ -500,7 +500,6 @@ Partial Public Class Admin
             dbPublicHolidaysAdaptr.Update(dsPublicHolidays, "tblPublicHoliday")
             dbShiftHoursAdaptr.Update(dsShiftHours, "tblShiftHours")
             Call subUpdateWorkplace()
-            blnIsDirty = False
         Catch excError As Exception
             MessageBox.Show("A System Exception has occurred in routine - btnUpdate_Click: " & excError.Message, "Error Detected", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

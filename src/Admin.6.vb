@@ -20,9 +20,10 @@ Partial Public Class Admin
 
                 End Select
             End If
-            Call subHourglass(Me, False)
         Catch exp As Exception
             MessageBox.Show("A System Exception has occurred in routine - tvRosterTypes_AfterSelect: " & exp.Message, "Error Detected", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            Call subHourglass(Me, False)
         End Try
     End Sub
 
@@ -57,9 +58,10 @@ Partial Public Class Admin
             MsgBox("Roster Type " & txtNewRosterType.Text & " added", MsgBoxStyle.Information, "New Roster Type")
             txtNewRosterType.Text = ""
 
-            Call subHourglass(Me, False)
         Catch exp As Exception
             MessageBox.Show("A System Exception has occurred in routine - btnAddRosterType_Click: " & exp.Message, "Error Detected", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            Call subHourglass(Me, False)
         End Try
     End Sub
 
@@ -92,9 +94,10 @@ Partial Public Class Admin
             MsgBox("Employment Group " & txtNewEmploymentGroup.Text & " added", MsgBoxStyle.Information, "New Employment Group")
             txtNewEmploymentGroup.Text = ""
 
-            Call subHourglass(Me, False)
         Catch exp As Exception
             MessageBox.Show("A System Exception has occurred in routine - btnAddEmploymentGroup_Click: " & exp.Message, "Error Detected", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            Call subHourglass(Me, False)
         End Try
     End Sub
 
@@ -154,9 +157,10 @@ Partial Public Class Admin
             txtNewLoadedRate.Text = ""
             txtNewOrder.Text = ""
 
-            Call subHourglass(Me, False)
         Catch exp As Exception
             MessageBox.Show("A System Exception has occurred in routine - btnAddEmploymentCategory_Click: " & exp.Message, "Error Detected", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            Call subHourglass(Me, False)
         End Try
     End Sub
 
@@ -278,9 +282,10 @@ Partial Public Class Admin
             cboNewRosterType.SelectedIndex = -1
             cboNewRosterType.SelectedIndex = -1
 
-            Call subHourglass(Me, False)
         Catch exp As Exception
             MessageBox.Show("A System Exception has occurred in routine - btnAddPenaltyPeriod_Click: " & exp.Message, "Error Detected", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            Call subHourglass(Me, False)
         End Try
     End Sub
 
@@ -313,9 +318,10 @@ Partial Public Class Admin
             txtAddPublicHoliday.Text = ""
             dtpAddPublicHoliday.Text = ""
 
-            Call subHourglass(Me, False)
         Catch exp As Exception
             MessageBox.Show("A System Exception has occurred in routine - btnAddPublicHoliday_Click: " & exp.Message, "Error Detected", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            Call subHourglass(Me, False)
         End Try
     End Sub
 
@@ -359,9 +365,10 @@ Partial Public Class Admin
             txtAddThreshold.Text = ""
             txtAddBreakSize.Text = ""
 
-            Call subHourglass(Me, False)
         Catch exp As Exception
             MessageBox.Show("A System Exception has occurred in routine - btnAddShiftHours_Click: " & exp.Message, "Error Detected", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            Call subHourglass(Me, False)
         End Try
     End Sub
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btncancel.Click

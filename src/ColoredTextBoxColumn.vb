@@ -13,7 +13,7 @@ Public Class ColoredTextBoxColumn
         Dim Testvalue As Object
         Testvalue = MyBase.GetColumnValueAtRow(curmngrSrc, RowNumber)
         If Not Testvalue Is Nothing Then
-            Dim value As String = CStr(Testvalue)
+            Dim value As String = Testvalue.ToString()
             If value = "-" Then
                 BackColorBrush = Brushes.LightGreen
                 ForeColorBrush = Brushes.LightGreen

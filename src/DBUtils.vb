@@ -163,8 +163,9 @@ Public Class DBUtils
             End If
         Catch ex As Exception
             MsgBox("SLookup Error : " + ex.Message)
+            Throw
         Finally
-            cCom.Connection.Close()
+            If cTran Is Nothing Then cCom.Connection.Close()
         End Try
     End Function
     Public Shared Function SLookupOleConn(ByVal cCon As OleDbConnection, ByVal sFieldName As String, ByVal sTable As String, Optional ByVal sCriteria As String = "") As String
@@ -325,8 +326,10 @@ Public Class DBUtils
 
             ' Run SQL
             cCom.ExecuteNonQuery()
+            RunSQL = 0
         Catch ex As Exception
             MsgBox("Run SQL Error : " + ex.Message)
+            RunSQL = 9
         Finally
             cCom.Connection.Close()
         End Try
@@ -344,8 +347,10 @@ Public Class DBUtils
 
             ' Run SQL
             cCom.ExecuteNonQuery()
+            RunOLESQL = 0
         Catch ex As Exception
             MsgBox("Run SQL Error : " + ex.Message)
+            RunOLESQL = 9
         Finally
             cCom.Connection.Close()
         End Try
@@ -420,6 +425,7 @@ Public Class DBUtils
             End If
         Catch ex As Exception
             MsgBox("SCount Error : " + ex.Message)
+            Throw
         Finally
         End Try
     End Function

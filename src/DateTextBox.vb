@@ -52,7 +52,8 @@ Public Class DateTextBox
             SetSettings()
 
         Catch ex As Exception
-            'Do nothing
+            Msg = "The value in the text box is not a valid date"
+            SetSettings()
         End Try
 
     End Sub
@@ -73,7 +74,7 @@ Public Class DateTextBox
     End Function
 
     ''' <summary>
-    ''' Matches only lower-case "between" and "and". The +8 skips "between " and the +3 skips "and"
+    ''' Matches "between" and "and" in any case. The +8 skips "between " and the +3 skips "and"
     ''' plus one space. For "between 1/1/2005 and 2/1/2005", A=1 and C=18, so S1 is "1/1/2005" and
     ''' S2 is "2/1/2005".
     ''' </summary>
@@ -81,8 +82,8 @@ Public Class DateTextBox
         ' We test suc construction : Between 1.99 and 3.99
         Dim A, C As Integer
         Dim S1, S2 As String
-        A = InStr(1, Criteria, "between", vbBinaryCompare)
-        C = InStr(1, Criteria, "and", vbBinaryCompare)
+        A = InStr(1, Criteria, "between", vbTextCompare)
+        C = InStr(1, Criteria, "and", vbTextCompare)
         S1 = Trim(Mid(Criteria, A + 8, C - (A + 8)))
         S2 = Trim(Strings.Right(Criteria, Len(Criteria) - (C + 3)))
         If Not IsDate(S1) Then

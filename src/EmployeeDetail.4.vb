@@ -401,7 +401,8 @@ Partial Public Class EmployeeDetail
     End Sub
 
     ''' <summary>
-    ''' When there are changes, OK saves them and Cancel discards them. The DialogResult is compared
+    ''' When there are changes, OK checks and saves them (a failed check keeps the form open) and
+    ''' Cancel discards them. The DialogResult is compared
     ''' with vbOK, which has the same value as DialogResult.OK.
     ''' </summary>
     Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
@@ -411,7 +412,9 @@ Partial Public Class EmployeeDetail
                 "You have made changes. Click 'OK' to keep or 'Cancel' to discard", _
                     "Employee Details Changed", MessageBoxButtons.OKCancel, _
                 MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = vbOK Then
+                    If BeforeUpdateChecks() = False Then Exit Sub
                     subUpdateEmployeeDetails()
+                    If blnIsDirty = True Then Exit Sub
                 End If
             End If
 

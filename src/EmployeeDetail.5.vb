@@ -437,9 +437,7 @@ Partial Public Class EmployeeDetail
                     strSQLStatement = "INSERT INTO [tblRoster] (EmployeeID, WeekNo, WeekDaySequence, RosterDate, Available, AvailableBeforeAfter, AvailableTime, HourlyRate) VALUES (" & _
                     dsTemp.Tables(0).Rows(intRecord).Item(0) & ", " & intWeekNo & ", " & lngDayAdd + 1 & ", " & _
                     Utils.fnMediumDate(CType(DateAdd(DateInterval.Day, lngDayAdd, dtePassDate), String)) & ", " & _
-                    dsTemp.Tables(0).Rows(intRecord).Item(1 + intCount) & ", ?, #" & _
-                    dsTemp.Tables(0).Rows(intRecord).Item(3 + intCount) & "#, " & _
-                    dsTemp.Tables(0).Rows(intRecord).Item(22) & ")"
+                    dsTemp.Tables(0).Rows(intRecord).Item(1 + intCount) & ", ?, ?, ?)"
 
                     ' No transaction is set on these commands, so each day's insert stands on its
                     ' own. If one fails, the rows for earlier days remain, and fnEmployeeinRoster
@@ -447,11 +445,12 @@ Partial Public Class EmployeeDetail
                     oledbCMD = oledbDA.SelectCommand.Connection.CreateCommand
                     oledbCMD.CommandText = strSQLStatement
                     oledbCMD.CommandType = CommandType.Text
-                    ' OLE DB binds ? by position, not by parameter name, so this must stay the
-                    ' only placeholder in the statement. Appending "" turns a DBNull value into an
-                    ' empty string. The other values are joined into the SQL text, with the time
-                    ' wrapped in # as a date literal.
+                    ' OLE DB binds ? by position, not by parameter name, so the parameters follow
+                    ' the order of the placeholders. Appending "" turns a DBNull value into an
+                    ' empty string.
                     oledbCMD.Parameters.AddWithValue("@AvailableBeforeAfter", CStr(dsTemp.Tables(0).Rows(intRecord).Item(2 + intCount) & ""))
+                    oledbCMD.Parameters.AddWithValue("@AvailableTime", dsTemp.Tables(0).Rows(intRecord).Item(3 + intCount))
+                    oledbCMD.Parameters.AddWithValue("@HourlyRate", dsTemp.Tables(0).Rows(intRecord).Item(22))
                     oledbCMD.ExecuteNonQuery()
 
                     ' Each day takes three columns, so this step must match the three names per
@@ -524,8 +523,8 @@ Partial Public Class EmployeeDetail
             objReader = objSQLCommand.ExecuteReader
             objSQLCommand.CommandText = strSQLStatement
             ' MAX returns a single row, so the loop reads one value. On an empty tblWeekNo that
-            ' value is DBNull, the assignment throws, the error is shown, and the function returns
-            ' 0.
+            ' value is DBNull, the assignment throws, the error is shown and passed on to the
+            ' caller, so no rows are inserted under week 0.
             Do While objReader.Read()
                 intWeekNo = objReader.Item(0)
             Loop
@@ -536,6 +535,7 @@ Partial Public Class EmployeeDetail
 
         Catch exc As System.Exception
             MessageBox.Show("A System Exception has occurred in routine - fnGetMaxWeekNo: " & exc.Message, "Error Detected", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Throw
         End Try
 
     End Function
@@ -559,7 +559,7 @@ Partial Public Class EmployeeDetail
             objReader = objSQLCommand.ExecuteReader
             objSQLCommand.CommandText = strSQLStatement
             ' MAX returns one row. On an empty tblWeekNo the DBNull assignment throws, and the
-            ' function returns the default Date after showing the error.
+            ' error is shown and passed on to the caller.
             Do While objReader.Read()
                 dteStartDate = objReader.Item(0)
             Loop
@@ -570,6 +570,7 @@ Partial Public Class EmployeeDetail
 
         Catch exc As System.Exception
             MessageBox.Show("A System Exception has occurred in routine - fnGetMaxWeekStartDate: " & exc.Message, "Error Detected", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Throw
         End Try
 
     End Function

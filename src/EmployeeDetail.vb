@@ -744,7 +744,7 @@ Partial Public Class EmployeeDetail
         Me.chkThursday.Name = "chkThursday"
         Me.chkThursday.Size = New System.Drawing.Size(16, 16)
         Me.chkThursday.TabIndex = 34
-        Me.chkThursday.Tag = "ThursdaydayAvailable; Available Thursday;checkbox"
+        Me.chkThursday.Tag = "ThursdayAvailable; Available Thursday;checkbox"
         '
         'chkWednesday
         '

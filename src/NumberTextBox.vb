@@ -67,11 +67,11 @@ Public Class NumberTextBox
 
                 End If
             End If
-            ' Any exception skips SetSettings and leaves Msg as already set.
             SetSettings()
 
         Catch exp As Exception
-
+            Msg = "The value in the text box is not numeric"
+            SetSettings()
         End Try
     End Sub
 

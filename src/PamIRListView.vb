@@ -137,9 +137,9 @@ Public Class PamIRListView
                         ElseIf DateFormat = 7 Then
                             vals(i) = CType(dr(i), Date).ToString("dd-MMM-yy")
                         ElseIf DateFormat = 8 Then
-                            vals(i) = CType(dr(i), Date).ToString("dd-MMM-yyyy hh:mm:ss")
+                            vals(i) = CType(dr(i), Date).ToString("dd-MMM-yyyy HH:mm:ss")
                         ElseIf DateFormat = 9 Then
-                            vals(i) = CType(dr(i), Date).ToString("dd-MMM-yyyy hh:mm")
+                            vals(i) = CType(dr(i), Date).ToString("dd-MMM-yyyy HH:mm")
                         Else
                             ' Any DateFormat other than 0, 7, 8 or 9 falls back to this short
                             ' format.
@@ -287,7 +287,7 @@ Public Class PamIRListView
         Next
     End Sub
 
-    <System.ComponentModel.DefaultValue(GetType(Long), "DataSourceTypes.DataTable")> _
+    <System.ComponentModel.DefaultValue(GetType(DataSourceTypes), "DataTable")> _
     Public Property DataSourceType() As DataSourceTypes
         Get
             Return (DSourceType)

@@ -72,7 +72,7 @@ Module REUtils
                             "[tblPenaltyPeriod].[PenaltyPeriodRate] " & _
                      "FROM [tblPenaltyPeriod] " & _
                      "WHERE [tblPenaltyPeriod].[RosterTypeID] = " & dsEmployeeData.Tables(0).Rows(0)(4) & " AND " & _
-                            "[tblPenaltyPeriod].[DayofWeek] = " & DatePart(DateInterval.Weekday, dtRosterDate)
+                            "[tblPenaltyPeriod].[DayofWeek] = " & DatePart(DateInterval.Weekday, dtRosterDate) - 1
 
             ' Each query gets a fresh command from the same connection and replaces the adapter's
             ' SelectCommand, while the adapter itself is reused.
@@ -132,12 +132,12 @@ Module REUtils
                     'start and finish both occur in the PP
                     savefnCalcCost = fnCalcCost2(dtStartTime, _
                                                 dtFinishTime, _
-                                                dsPenaltyPeriod.Tables(0).Rows(0)(2))
+                                                dsPenaltyPeriod.Tables(0).Rows(0)(2) * dsEmployeeData.Tables(0).Rows(0)(1))
                 ElseIf dtStartTime >= dsPenaltyPeriod.Tables(0).Rows(0)(0) Then
                     'Shift starts in the PP but finishes after it
                     dclTestCost = fnCalcCost2(dtStartTime, _
                                         CDate(dsPenaltyPeriod.Tables(0).Rows(0)(1)), _
-                                        dsPenaltyPeriod.Tables(0).Rows(0)(2))
+                                        dsPenaltyPeriod.Tables(0).Rows(0)(2) * dsEmployeeData.Tables(0).Rows(0)(1))
                     ' The shift is split at the period end: the penalty part first, then the rest
                     ' at HourlyRate.
                     savefnCalcCost = dclTestCost + fnCalcCost2(dsPenaltyPeriod.Tables(0).Rows(0)(1), _
@@ -150,7 +150,7 @@ Module REUtils
                             dsEmployeeData.Tables(0).Rows(0)(1))
                     savefnCalcCost = dclTestCost + fnCalcCost2(dsPenaltyPeriod.Tables(0).Rows(0)(0), _
                                 dtFinishTime, _
-                                dsPenaltyPeriod.Tables(0).Rows(0)(2))
+                                dsPenaltyPeriod.Tables(0).Rows(0)(2) * dsEmployeeData.Tables(0).Rows(0)(1))
                 End If
 
             ElseIf TimeValue(CStr(dtFinishTime)) = CDate("00:00") And _
@@ -167,7 +167,7 @@ Module REUtils
                     'shift starts within the PP
                     savefnCalcCost = fnCalcCost2(dtStartTime, _
                                                 dtFinishTime, _
-                                                CDec(dsPenaltyPeriod.Tables(0).Rows(0)(2)))
+                                                CDec(dsPenaltyPeriod.Tables(0).Rows(0)(2) * dsEmployeeData.Tables(0).Rows(0)(1)))
                 Else
                     'shift starts before the PP
                     dclTestCost = fnCalcCost2(dtStartTime, _
@@ -175,7 +175,7 @@ Module REUtils
                                                 CDec(dsEmployeeData.Tables(0).Rows(0)(1)))
                     savefnCalcCost = dclTestCost + fnCalcCost2(dsPenaltyPeriod.Tables(0).Rows(0)(0), _
                                                 dtFinishTime, _
-                                                CDec(dsPenaltyPeriod.Tables(0).Rows(0)(2)))
+                                                CDec(dsPenaltyPeriod.Tables(0).Rows(0)(2) * dsEmployeeData.Tables(0).Rows(0)(1)))
                 End If
 
             ElseIf TimeValue(CStr(dtFinishTime)) <> CDate("00:00") And _
@@ -186,14 +186,14 @@ Module REUtils
                 If dtStartTime >= dsPenaltyPeriod.Tables(0).Rows(0)(0) Then
                     savefnCalcCost = fnCalcCost2(dtStartTime, _
                                     dtFinishTime, _
-                                    CDec(dsPenaltyPeriod.Tables(0).Rows(0)(2)))
+                                    CDec(dsPenaltyPeriod.Tables(0).Rows(0)(2) * dsEmployeeData.Tables(0).Rows(0)(1)))
                 Else
                     dclTestCost = fnCalcCost2(dtStartTime, _
                                     CDate(dsPenaltyPeriod.Tables(0).Rows(0)(0)), _
                                     CDec(dsEmployeeData.Tables(0).Rows(0)(1)))
                     savefnCalcCost = dclTestCost + fnCalcCost2(dsPenaltyPeriod.Tables(0).Rows(0)(0), _
                                             dtFinishTime, _
-                                            CDec(dsPenaltyPeriod.Tables(0).Rows(0)(2)))
+                                            CDec(dsPenaltyPeriod.Tables(0).Rows(0)(2) * dsEmployeeData.Tables(0).Rows(0)(1)))
                 End If
 
             Else
@@ -203,7 +203,7 @@ Module REUtils
                 If dtStartTime >= dsPenaltyPeriod.Tables(0).Rows(0)(0) Then
                     savefnCalcCost = fnCalcCost2(dtStartTime, _
                                     dtFinishTime, _
-                                    CDec(dsPenaltyPeriod.Tables(0).Rows(0)(2)))
+                                    CDec(dsPenaltyPeriod.Tables(0).Rows(0)(2) * dsEmployeeData.Tables(0).Rows(0)(1)))
 
 
                 Else
@@ -213,7 +213,7 @@ Module REUtils
                                     CDec(dsEmployeeData.Tables(0).Rows(0)(1)))
                     savefnCalcCost = dclTestCost + fnCalcCost2(dsPenaltyPeriod.Tables(0).Rows(0)(0), _
                                             dtFinishTime, _
-                                            CDec(dsPenaltyPeriod.Tables(0).Rows(0)(2)))
+                                            CDec(dsPenaltyPeriod.Tables(0).Rows(0)(2) * dsEmployeeData.Tables(0).Rows(0)(1)))
                 End If
 
             End If
@@ -325,9 +325,8 @@ Module REUtils
 
             ' The DayofWeek matched above is the weekday of the day before dtRosterDate, with
             ' DatePart counting Sunday as 1, taken Mod 7 as Setup stores it (Sunday 0 to Saturday
-            ' 6). savefnCalcCost uses the roster date itself, so the two read different
-            ' tblPenaltyPeriod rows for the same date. The ORDER BY on
-            ' PenaltyPeriodStart is what lets the cursor loop walk the periods forward.
+            ' 6). savefnCalcCost takes the roster date's own weekday less one, the same day. The
+            ' ORDER BY on PenaltyPeriodStart is what lets the cursor loop walk the periods forward.
             oledbCMD = oledbDA.SelectCommand.Connection.CreateCommand
             oledbCMD.CommandText = strSQL
             oledbCMD.CommandType = CommandType.Text

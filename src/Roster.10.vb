@@ -463,6 +463,7 @@ Partial Public Class Roster
             For intCount = 0 To dgRosterType.BindingContext(dgRosterType.DataSource, dgRosterType.DataMember).Count - 1
                 'Determine the hourly rate for each employee for the current week.
                 dclHourlyRate = fnGetRosterHourlyRate(dtRoster.Rows(intCount)("EmployeeID"), intCurrentWeekNo)
+                intDayCount = 0
                 'Repeat loop as many times as there are dates in roster and call function to determine cost of roster.
                 'The calculation is the same as in the dsRoster_ColumnChanged Event
                 For intDateCount = 2 To 14 Step 2

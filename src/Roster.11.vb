@@ -431,15 +431,15 @@ Partial Public Class Roster
                 fnMediumDate(CStr(DateAdd(DateInterval.Day, intDayCounter + intIncrement, dtCurrentWeekDate))) & _
                 ", " & _
                             ds.Tables(0).Rows(intCounter)(1 + intColumnCounter) & _
-                            ", ?, #" & _
-                            ds.Tables(0).Rows(intCounter)(3 + intColumnCounter) & "#, " & _
-                            ds.Tables(0).Rows(intCounter)(22) & ")"
+                            ", ?, ?, ?)"
                 oledbCMD = oledbDA.SelectCommand.Connection.CreateCommand
                 oledbCMD.CommandText = strSQL
                 oledbCMD.CommandType = CommandType.Text
-                ' The only ? placeholder, so position matters. Concatenating with "" stores a null
+                ' The ? placeholders bind by position. Concatenating with "" stores a null
                 ' BeforeAfter value as an empty string.
                 oledbCMD.Parameters.AddWithValue("?", "" & ds.Tables(0).Rows(intCounter)(2 + intColumnCounter))
+                oledbCMD.Parameters.AddWithValue("?", ds.Tables(0).Rows(intCounter)(3 + intColumnCounter))
+                oledbCMD.Parameters.AddWithValue("?", ds.Tables(0).Rows(intCounter)(22))
                 oledbCMD.ExecuteNonQuery()
 
                 ' After day 6 this reaches 21, which is why HourlyRate is read from fixed column

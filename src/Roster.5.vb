@@ -46,7 +46,7 @@ Partial Public Class Roster
 
             For intRow = 0 To (dsTemp.Tables(0).Rows.Count - 1)
                 tvRosterTypes.Nodes(0).Nodes.Add(New TreeNode(dsTemp.Tables(0).Rows(intRow).Item(0)))
-                tvRosterTypes.Tag = Str(dsTemp.Tables(0).Rows(intRow).Item(1))
+                tvRosterTypes.Nodes(0).Nodes(intRow).Tag = Str(dsTemp.Tables(0).Rows(intRow).Item(1))
             Next
 
             tvRosterTypes.ExpandAll()

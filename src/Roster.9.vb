@@ -104,8 +104,8 @@ Partial Public Class Roster
     End Sub
 
     ''' <summary>
-    ''' Only the time part of dtTime reaches the query. Its text follows the current culture,
-    ''' wrapped in the # delimiters Access uses for date/time literals.
+    ''' Only the time part of dtTime reaches the query, as 24-hour invariant text wrapped in the
+    ''' # delimiters Access uses for date/time literals.
     ''' </summary>
     Public Shared Function fnFormatTime(ByVal dtTime As Date) As String
         'routine returns the given time formatted for an Access statement, within pound signs
@@ -115,7 +115,7 @@ Partial Public Class Roster
         Dim strFormattedTime As String  'roster time formatted for query with pound signs
 
         'get the roster's time and place within pound signs for query
-        strFormattedTime = "#" & TimeValue(dtTime) & "#"
+        strFormattedTime = "#" & dtTime.ToString("HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "#"
 
         Return strFormattedTime
 
@@ -203,6 +203,7 @@ Partial Public Class Roster
             'hide data access starting
             Utils.subHourglass(Me, False)
         Catch objException As Exception
+            Utils.subHourglass(Me, False)
             System.Windows.Forms.MessageBox.Show("A System Exception has occurred in routine - tvRosterTypes_AfterSelect: " & objException.Message, "Error Detected", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 

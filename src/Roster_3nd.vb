@@ -96,12 +96,20 @@ Partial Public Class Roster
         ' this form sets its own command before filling.
         Me.oledbDA.SelectCommand = oledbCMD
         ' dsOld is typed Object, so Tables and Rows below are late bound. If last week has no
-        ' rows, the sub exits with the new tblWeekNo row already inserted and the combo and grid
-        ' not refreshed.
+        ' rows, the sub takes the new tblWeekNo row out again and exits.
         Me.oledbDA.Fill(dsOld)
 
         'Check for No existing Roster in Latest Week – Cannot Copy
-        If dsOld.Tables(0).Rows.Count = 0 Then Exit Sub
+        If dsOld.Tables(0).Rows.Count = 0 Then
+            ' Nothing to copy: the week inserted above is taken out again, and the week on screen
+            ' stays the current one.
+            oledbCMD = Me.oledbDA.SelectCommand.Connection.CreateCommand
+            oledbCMD.CommandText = "DELETE * FROM [tblWeekNo] WHERE [WeekNo] = ?"
+            oledbCMD.Parameters.AddWithValue("?", intCurrentWeekNo)
+            oledbCMD.ExecuteNonQuery()
+            intCurrentWeekNo = cboWeekNo.SelectedValue
+            Exit Sub
+        End If
 
         Dim intEmployeeCurrent As Integer
 
@@ -135,8 +143,7 @@ Partial Public Class Roster
                         dsOld.Tables(0).Rows(intEmpRow).Item(1) & ", " & _
                         Utils.fnMediumDate(DateAdd(DateInterval.Day, (intDays + 7), dtLastDate)) & ", #" & _
                         dsOld.Tables(0).Rows(intEmpRow).Item(2) & "#, #" & _
-                        dsOld.Tables(0).Rows(intEmpRow).Item(3) & "#, " & _
-                        dsOld.Tables(0).Rows(intEmpRow).Item(4) & ") "
+                        dsOld.Tables(0).Rows(intEmpRow).Item(3) & "#, ?) "
 
             ' RosterDate is last week's start + 7 + intDays, so it follows the row's position
             ' within the employee, not WeekDaySequence. The third row (intDays 2) lands on start +
@@ -146,6 +153,7 @@ Partial Public Class Roster
             oledbCMD = Me.oledbDA.SelectCommand.Connection.CreateCommand
             oledbCMD.CommandText = sql
             oledbCMD.CommandType = CommandType.Text
+            oledbCMD.Parameters.AddWithValue("?", dsOld.Tables(0).Rows(intEmpRow).Item(4))
             oledbCMD.ExecuteNonQuery()
 
             intDays = intDays + 1
@@ -415,6 +423,8 @@ Partial Public Class Roster
         With myGraphics
             .DrawLine(btLine, ptDefaultStartPoint, ptDefaultEndPoint)
         End With
+        btLine.Dispose()
+        myGraphics.Dispose()
 
     End Sub
 

@@ -62,12 +62,11 @@ Partial Public Class Roster
                 rptWeeklyRoster1.SetDataSource(dsPrintDataSource)
                 crvReport.ReportSource = rptWeeklyRoster1
                 crvReport.PrintReport()
-                Utils.subHourglass(Me, False)
             End If
         Catch exc As Exception
             MsgBox("Print Error : " & exc.Message, MsgBoxStyle.Critical)
         Finally
-
+            Utils.subHourglass(Me, False)
 
         End Try
 
@@ -129,6 +128,7 @@ Partial Public Class Roster
             fnNoCommencementDate = blnNoDate
         Catch ex As Exception
             MessageBox.Show("A System Exception has occurred in routine - fnNoCommencementDate: " & ex.Message, "Error Detected", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            fnNoCommencementDate = True
         End Try
     End Function
 

@@ -70,6 +70,7 @@ Option Explicit On
             EventArgs.Cancel = e.Cancel
 
             RaiseEvent Validatedata(sender, EventArgs)
+            e.Cancel = EventArgs.Cancel
             Msg = EventArgs.Message
             If Msg <> "" Then
 

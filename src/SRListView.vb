@@ -124,9 +124,9 @@ Public Class SRListView
                         ElseIf DateFormat = 7 Then
                             NewRowArray(iCol) = CDate(r(iCol)).ToString("dd-MMM-yy")
                         ElseIf DateFormat = 8 Then
-                            NewRowArray(iCol) = CDate(r(iCol)).ToString("dd-MMM-yyyy hh:mm:ss")
+                            NewRowArray(iCol) = CDate(r(iCol)).ToString("dd-MMM-yyyy HH:mm:ss")
                         ElseIf DateFormat = 9 Then
-                            NewRowArray(iCol) = CDate(r(iCol)).ToString("dd-MMM-yyyy hh:mm")
+                            NewRowArray(iCol) = CDate(r(iCol)).ToString("dd-MMM-yyyy HH:mm")
                         Else
                             NewRowArray(iCol) = CDate(r(iCol)).ToString("dd/MM/yy")
                         End If
@@ -269,7 +269,7 @@ Public Class SRListView
         End With
     End Sub
 
-    <System.ComponentModel.DefaultValue(GetType(Long), "DataSourceTypes.DataTable")> _
+    <System.ComponentModel.DefaultValue(GetType(DataSourceTypes), "DataTable")> _
     Public Property DataSourceType() As DataSourceTypes
         Get
             Return DSourceType

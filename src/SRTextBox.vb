@@ -32,6 +32,8 @@ Imports Microsoft.VisualBasic
         InitializeComponent()
 
         'Add any initialization after the InitializeComponent() call
+        components = New System.ComponentModel.Container
+        components.Add(TT)
     End Sub
 
     'Default Methods & Properties
@@ -247,9 +249,9 @@ Imports Microsoft.VisualBasic
         If Me.DataBindings.Count > 0 AndAlso Not CType(Me.DataBindings("Data"), Windows.Forms.Binding) Is Nothing AndAlso TypeOf CType(Me.DataBindings("Data"), Windows.Forms.Binding).DataSource Is DataSet Then
             ncol = CType(CType(Me.DataBindings("Data"), Windows.Forms.Binding).DataSource, DataSet).Tables(Me.DataBindings("Data").BindingMemberInfo.BindingPath).Columns
             Dim nfield As String = Me.DataBindings("Data").BindingMemberInfo.BindingField
-            If ncol.Item(nfield).AllowDBNull Then
-                ' This writes to the first row of the table named by the binding path.
-                CType(Me.DataBindings("Data").DataSource, DataSet).Tables(Me.DataBindings("Data").BindingMemberInfo.BindingPath).Rows(0).Item(Me.DataBindings("Data").BindingMemberInfo.BindingField) = System.DBNull.Value
+            If ncol.Item(nfield).AllowDBNull AndAlso Me.DataBindings("Data").BindingManagerBase.Count > 0 Then
+                ' This writes to the row the binding stands on.
+                CType(Me.DataBindings("Data").BindingManagerBase.Current, DataRowView).Item(Me.DataBindings("Data").BindingMemberInfo.BindingField) = System.DBNull.Value
             End If
         End If
 

@@ -43,7 +43,8 @@ Public Class Search
             If strFilter = "" Then
                 ' The inner joins keep only employees whose category has a group and whose group
                 ' has a roster type; anyone missing a link in that chain never appears. Age is
-                ' whole days over 365, truncated, so 10000 days gives 27.39 and shows 27. Status 1
+                ' whole years, the yyyymmdd of today less that of the birth date over 10000,
+                ' truncated, so it goes up on the birthday itself. Status 1
                 ' shows Unloaded, and every other value shows Loaded. Break is blank for 0 and Y
                 ' for anything else.
                 strFilter = "SELECT " & _
@@ -54,7 +55,7 @@ Public Class Search
                                    "[tblEmployeeCategory].[EmploymentCategory] as [Employment Category], " & _
                                    "iif([tblEmployee].[EmploymentStatusID] = 1, 'Unloaded', 'Loaded') As [Status], " & _
                                    "[tblEmployee].[DateofBirth] As [DOB], " & _
-                                   "format(Int(DateDiff('d',[tblEmployee].[DateofBirth],Date())/365), '#0') As [Age], " & _
+                                   "format(Int((Format(Date(), 'yyyymmdd') - Format([tblEmployee].[DateofBirth], 'yyyymmdd'))/10000), '#0') As [Age], " & _
                                    "[tblEmployee].[HourlyRate] As [Hourly Rate], " & _
                                    "IIf([tblEmployee].[EligibleforBreak] = 0, ' ', 'Y') As [Break] " & _
                                "FROM  ((tblRosterType " & _
@@ -68,10 +69,10 @@ Public Class Search
                                "[tblEmployee].[Name] As [Name], " & _
                                "[tblRosterType].[RosterType] As [Roster Type], " & _
                                "[tblEmploymentGroup].[EmploymentGroup] As [Employment Group], " & _
-                               "[tblEmployeeCategory].[EmploymentCategory] as [Employee Category], " & _
+                               "[tblEmployeeCategory].[EmploymentCategory] as [Employment Category], " & _
                              "iif([tblEmployee].[EmploymentStatusID] = 1, 'Unloaded', 'Loaded') As [Status], " & _
                                "[tblEmployee].[DateofBirth] As [DOB], " & _
-                               "format(Int(DateDiff('d',[tblEmployee].[DateofBirth],Date())/365), '#0') As [Age], " & _
+                               "format(Int((Format(Date(), 'yyyymmdd') - Format([tblEmployee].[DateofBirth], 'yyyymmdd'))/10000), '#0') As [Age], " & _
                                "[tblEmployee].[HourlyRate] As [Hourly Rate], " & _
                                "IIf([tblEmployee].[EligibleforBreak] = 0, ' ', 'Y') As [Break] " & _
                            "FROM  ((tblRosterType " & _
@@ -464,7 +465,7 @@ Public Class Search
                                 "[tblEmployeeCategory].[EmploymentCategory] as [Employment Category], " & _
                                 "iif([tblEmployee].[EmploymentStatusID] = 1, 'Unloaded', 'Loaded') As [Status], " & _
                                 "[tblEmployee].[DateofBirth] As [DOB], " & _
-                                "format(Int(DateDiff('d',[tblEmployee].[DateofBirth],Date())/365), '#0') As [Age], " & _
+                                "format(Int((Format(Date(), 'yyyymmdd') - Format([tblEmployee].[DateofBirth], 'yyyymmdd'))/10000), '#0') As [Age], " & _
                                 "[tblEmployee].[HourlyRate] As [Hourly Rate], " & _
                                 "IIf([tblEmployee].[EligibleforBreak] = 0, ' ', 'Y') As [Break] " & _
                             "FROM  ((tblRosterType " & _
@@ -477,10 +478,10 @@ Public Class Search
                             "[tblEmployee].[Name] As [Name], " & _
                             "[tblRosterType].[RosterType] As [Roster Type], " & _
                             "[tblEmploymentGroup].[EmploymentGroup] As [Employment Group], " & _
-                            "[tblEmployeeCategory].[EmploymentCategory] as [Employee Category], " & _
+                            "[tblEmployeeCategory].[EmploymentCategory] as [Employment Category], " & _
                         "iif([tblEmployee].[EmploymentStatusID] = 1, 'Unloaded', 'Loaded') As [Status], " & _
                             "[tblEmployee].[DateofBirth] As [DOB], " & _
-                            "format(Int(DateDiff('d',[tblEmployee].[DateofBirth],Date())/365), '#0') As [Age], " & _
+                            "format(Int((Format(Date(), 'yyyymmdd') - Format([tblEmployee].[DateofBirth], 'yyyymmdd'))/10000), '#0') As [Age], " & _
                             "[tblEmployee].[HourlyRate] As [Hourly Rate], " & _
                             "IIf([tblEmployee].[EligibleforBreak] = 0, ' ', 'Y') As [Break] " & _
                         "FROM  ((tblRosterType " & _
@@ -518,11 +519,10 @@ Public Class Search
             ' just to send it to the printer.
             Me.crvReport.PrintReport()
 
-            Utils.subHourglass(Me, False)
-
         Catch ex As Exception
             MessageBox.Show("A System Exception has occurred in routine - btnPrint_Click: " & ex.Message, "Error Detected", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
+            Utils.subHourglass(Me, False)
             ' Because Fill restores the state it found, this closes the connection only if it was
             ' already open before printing.
             If oCmd.Connection.State = ConnectionState.Open Then oCmd.Connection.Close()

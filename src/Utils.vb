@@ -21,6 +21,9 @@ Public Class Utils
         ByVal lpClassName As String, _
         ByVal lpWindowName As String) As IntPtr
 
+    Private Declare Function GetCurrentThreadId Lib "kernel32" Alias "GetCurrentThreadId" ( _
+    ) As Integer
+
     Public Shared Function SwitchWindow(ByVal sWindowName As String)
         Dim hWnd As IntPtr = GetHandle(sWindowName)
         Dim dwProcessId As IntPtr
@@ -30,17 +33,17 @@ Public Class Utils
             'Get ProcessID for this Window's thread
             Dim lngThreadID As Integer = _
                     GetWindowThreadProcessId( _
-                    dwProcessId, System.IntPtr.Zero)
+                    hWnd, System.IntPtr.Zero)
             'Somehow connect our thread to target thread
             'This destroys our ability to use the Keyboard
-            AttachThreadInput(lngThreadID, 0, True)
+            AttachThreadInput(lngThreadID, GetCurrentThreadId(), True)
 
             'Bring window to top
             SetForegroundWindow(hWnd)
 
             'Disconnect our thread
             'Restoring Keyboard
-            AttachThreadInput(lngThreadID, 0, False)
+            AttachThreadInput(lngThreadID, GetCurrentThreadId(), False)
         End If
     End Function
 
@@ -178,7 +181,7 @@ Public Class Utils
     End Function
     Public Shared Sub subDBHouseKeeping(ByVal frm As Form, ByVal cnn As SqlClient.SqlConnection, _
                                     ByVal strParentTable As String, ByVal strParentTableKeyName As String, _
-                                    ByVal strChildTable As Integer, ByVal strChildTableForeignKeyName As String, _
+                                    ByVal strChildTable As String, ByVal strChildTableForeignKeyName As String, _
                                     ByVal strKeyType As String)
 
         ' Get all the parent values and then check their occurrence in the child table
@@ -233,7 +236,7 @@ Public Class Utils
             ' note ti allow nested groupboxes and panels...
             If (cntrl.Controls.Count > 0) AndAlso _
                Not TypeOf cntrl Is SRTextBox Then
-                Call BindControls(cntrl, ds)
+                Call BindControls(cntrl, ds, TableNumber)
             End If
 
             If TypeOf cntrl Is SRTextBox Then
@@ -385,9 +388,9 @@ Public Class Utils
 
         Select Case strStartOrEnd
             Case "S"
-                dt = CDate("01." & Mid(strYearMonth, 5, 2) & "." & Left(strYearMonth, 4))
+                dt = DateSerial(Left(strYearMonth, 4), Mid(strYearMonth, 5, 2), 1)
             Case "E"
-                dt = CDate("01." & Mid(strYearMonth, 5, 2) & "." & Left(strYearMonth, 4))
+                dt = DateSerial(Left(strYearMonth, 4), Mid(strYearMonth, 5, 2), 1)
                 dt = DateAdd("m", 1, dt)
                 dt = DateAdd("d", -1, dt)
         End Select
@@ -773,13 +776,16 @@ Public Class Utils
                                                                 SQLDate(grp.Text) & ", "
                                         ElseIf strFieldType = "money" Then
                                             FormatInsertStmt = FormatInsertStmt & _
-                                                                Format(grp.Text, "0.00") & ", "
+                                                                Format(CDec(grp.Text), "0.00") & ", "
                                         ElseIf strFieldType = "text" OrElse strFieldType = "time" Then
                                             FormatInsertStmt = FormatInsertStmt & "'" & _
                                                                 Replace(grp.Text, "'", "''") & "', "
                                         ElseIf strFieldType = "integer" Then
                                             FormatInsertStmt = FormatInsertStmt & _
                                                                 CInt(grp.Text) & ", "
+                                        ElseIf strFieldType = "decimal" Then
+                                            FormatInsertStmt = FormatInsertStmt & _
+                                                                CStr(CDec(grp.Text)) & ", "
                                         End If
                                     ElseIf TypeOf grp Is GroupBox Then
                                         For Each iIsOk In grp.Controls
@@ -790,13 +796,16 @@ Public Class Utils
                                                                         SQLDate(iIsOk.Text) & ", "
                                                 ElseIf strFieldType = "money" Then
                                                     FormatInsertStmt = FormatInsertStmt & _
-                                                                        Format(iIsOk.Text, "0.00") & ", "
+                                                                        Format(CDec(iIsOk.Text), "0.00") & ", "
                                                 ElseIf strFieldType = "text" OrElse strFieldType = "time" Then
                                                     FormatInsertStmt = FormatInsertStmt & "'" & _
                                                                         Replace(iIsOk.Text, "'", "''") & "', "
                                                 ElseIf strFieldType = "integer" Then
                                                     FormatInsertStmt = FormatInsertStmt & _
                                                                         CInt(iIsOk.Text) & ", "
+                                                ElseIf strFieldType = "decimal" Then
+                                                    FormatInsertStmt = FormatInsertStmt & _
+                                                                        CStr(CDec(iIsOk.Text)) & ", "
                                                 End If
                                             End If
                                         Next iIsOk
@@ -813,7 +822,7 @@ Public Class Utils
                                                         SQLDate(iIsOk.Text) & ", "
                                 ElseIf strFieldType = "money" Then
                                     FormatInsertStmt = FormatInsertStmt & _
-                                                        Format(iIsOk.Text, "0.00") & ", "
+                                                        Format(CDec(iIsOk.Text), "0.00") & ", "
                                 ElseIf strFieldType = "text" OrElse strFieldType = "time" Then
                                     FormatInsertStmt = FormatInsertStmt & "'" & _
                                                         Replace(iIsOk.Text, "'", "''") & "', "
@@ -842,7 +851,7 @@ Public Class Utils
                             End If
                         Next iIsOk
 
-                    ElseIf (TypeOf tab Is TextBox) And (tab.Enabled) And (NZ(tab.Tag, "") <> "") Then
+                    ElseIf (TypeOf tab Is TextBox Or TypeOf tab Is ComboBox) And (tab.Enabled) And (NZ(tab.Tag, "") <> "") Then
 
                         'Obviously we want to ignore controls if they don't have a tag
                         strFieldType = LCase(DissembleTag(tab.Tag, 2))
@@ -851,13 +860,19 @@ Public Class Utils
                                                 SQLDate(tab.Text) & ", "
                         ElseIf strFieldType = "money" Then
                             FormatInsertStmt = FormatInsertStmt & _
-                                                Format(tab.Text, "0.00") & ", "
+                                                Format(CDec(tab.Text), "0.00") & ", "
                         ElseIf strFieldType = "text" OrElse strFieldType = "time" Then
                             FormatInsertStmt = FormatInsertStmt & "'" & _
                                                 Replace(tab.Text, "'", "''") & "', "
                         ElseIf strFieldType = "integer" Then
                             FormatInsertStmt = FormatInsertStmt & _
                                                 CInt(tab.Text) & ", "
+                        ElseIf strFieldType = "decimal" Then
+                            FormatInsertStmt = FormatInsertStmt & _
+                                                CStr(CDec(tab.Text)) & ", "
+                        ElseIf strFieldType = "valuemember" Then
+                            FormatInsertStmt = FormatInsertStmt & _
+                                                CType(tab, ComboBox).SelectedValue & ", "
                         End If
                     ElseIf (TypeOf tab Is CheckBox) And (tab.Enabled) And (NZ(tab.Tag, "") <> "") Then
 
@@ -995,7 +1010,7 @@ Public Class Utils
     End Function
 
 
-    Public Shared Function ValidateData(ByVal frm As Form) As Boolean
+    Public Shared Function ValidateData(ByVal frm As Control) As Boolean
 
         Dim idx As Control
         Dim iIsOk As Control
@@ -1008,7 +1023,11 @@ Public Class Utils
         Try
 
             For Each iIsOk In frm.Controls
-                If TypeOf iIsOk Is Panel Or TypeOf iIsOk Is GroupBox Then
+                If TypeOf iIsOk Is TabControl Then
+                    For Each idx In iIsOk.Controls
+                        If Not ValidateData(idx) Then Exit Function
+                    Next idx
+                ElseIf TypeOf iIsOk Is Panel Or TypeOf iIsOk Is GroupBox Then
                     For Each idx In iIsOk.Controls
                         If (TypeOf idx Is TextBox) And (idx.Enabled) And (NZ(idx.Tag, "") <> "") Then
                             'Obviously we want to ignore controls if they don't have a tag
@@ -1128,6 +1147,7 @@ Public Class Utils
             Dim strSQL As String = _
                 "SELECT [WeekStartDay], [WeekStartDayName] FROM [tblWeekStartDay] ORDER BY [WeekStartDay] "
             ds = DBUtils.ReturnADatasetOLE(oledbcnn, strSQL)
+            cbo.DataSource = Nothing
             cbo.Items.Clear()
 
             ' Data Combo
@@ -1149,6 +1169,7 @@ Public Class Utils
             Dim strSQL As String = _
                 "SELECT [EmployeeID], [Name] FROM [tblEmployee] ORDER BY [Name] "
             ds = DBUtils.ReturnADatasetOLE(oledbcnn, strSQL)
+            cbo.DataSource = Nothing
             cbo.Items.Clear()
 
             ' Data Combo

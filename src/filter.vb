@@ -60,10 +60,10 @@ Class ListViewColumnSorter : Implements IComparer
                         compareResult = -1
                     ElseIf txt1 <> "" And txt2 = "" Then
                         compareResult = 1
-                    Else
+                    ElseIf IsNumeric(txt1) And IsNumeric(txt2) Then
                         ' This is reached only when the texts differ. For "10" and "9", text order
                         ' puts "10" first, but the delta of 1 puts it after "9". "5" and "5.0"
-                        ' compare as 0. CDbl throws if either text is not a number.
+                        ' compare as 0. A text that is not a number keeps the text order.
                         Dim delta As Double = CDbl(listviewX.SubItems(ColumnToSort).Text) - CDbl(listviewY.SubItems(ColumnToSort).Text)
                         Select Case delta
                             Case Is < 0
@@ -206,10 +206,9 @@ Public Class Filter
                     End If
                 End If
                 If Not CType(oControl, ComboBox).SelectedItem Is Nothing And CStr(CType(oControl, ComboBox).SelectedValue) <> "" And oControl.Visible Then
-                    ' The field is ValueMember and the table name comes from the tag. Top-level
-                    ' plain combo boxes are filtered as dates, while those inside a GroupBox are
-                    ' filtered as numbers.
-                    Critlist(ControlCount) = FilterType(CType(oControl, ComboBox).SelectedValue, CType(oControl, ComboBox).ValueMember, "Date", True, DissembleTag(oControl.Tag, 0))
+                    ' The field is ValueMember and the table name comes from the tag. Plain combo
+                    ' boxes are filtered as numbers, at the top level as inside a GroupBox.
+                    Critlist(ControlCount) = FilterType(CType(oControl, ComboBox).SelectedValue, CType(oControl, ComboBox).ValueMember, "Numeric", True, DissembleTag(oControl.Tag, 0))
                 End If
                 ControlCount = ControlCount + 1
             ElseIf TypeOf oControl Is GroupBox Then

@@ -427,6 +427,7 @@ Partial Public Class Admin
             ' The commit comes before the datasets are refilled so that the refills read the
             ' emptied tables.
             trnInitialise.Commit()
+            trnInitialise = Nothing
 
 
             subFillRosterTypeds()
@@ -453,8 +454,8 @@ Partial Public Class Admin
                             "Initialise Database", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
         Catch eAny As Exception
-            ' This returns every table to its state before the button was pressed.
-            trnInitialise.Rollback()
+            ' Before the commit, this returns every table to its state before the button was pressed.
+            If Not trnInitialise Is Nothing Then trnInitialise.Rollback()
             MessageBox.Show("A System Exception has occurred in routine - btnInitialiseDB_Click: " & eAny.Message, "Error Detected", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub

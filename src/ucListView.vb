@@ -131,9 +131,9 @@ Public Class ucListView
                         ElseIf DateFormat = 7 Then
                             SRow(ColIdx) = (CDate(drv(ColIdx))).ToString("dd-MMM-yy")
                         ElseIf DateFormat = 8 Then
-                            SRow(ColIdx) = (CDate(drv(ColIdx))).ToString("dd-MMM-yyyy hh:mm:ss")
+                            SRow(ColIdx) = (CDate(drv(ColIdx))).ToString("dd-MMM-yyyy HH:mm:ss")
                         ElseIf DateFormat = 9 Then
-                            SRow(ColIdx) = (CDate(drv(ColIdx))).ToString("dd-MMM-yyyy hh:mm")
+                            SRow(ColIdx) = (CDate(drv(ColIdx))).ToString("dd-MMM-yyyy HH:mm")
                         Else
                             SRow(ColIdx) = (CDate(drv(ColIdx))).ToString("dd/MM/yy")
                         End If
@@ -268,7 +268,7 @@ Public Class ucListView
 
         End With
     End Sub
-    <System.ComponentModel.DefaultValue(GetType(Long), "DataSourceTypes.DataTable")> Public Property DataSourceType() As ucListView.DataSourceTypes
+    <System.ComponentModel.DefaultValue(GetType(DataSourceTypes), "DataTable")> Public Property DataSourceType() As ucListView.DataSourceTypes
         Get
             Return (DSourceType)
         End Get

@@ -59,7 +59,7 @@ Public Class EmployeeTests
     <Fact>
     Public Sub TheListShowsEveryEmployeeAndItsHeadersSortIt()
         Dim list As ucListView = OpenSearch().UclvEmployees
-        Dim age As String = Math.Floor((Today - #3/5/1990#).TotalDays / 365).ToString()
+        Dim age As String = (Today.Year - 1990 - If(Today < New Date(Today.Year, 3, 5), 1, 0)).ToString()
         Assert.Equal({"1", "Bob Smith", "Retail", "Sales", "Junior", "Unloaded", "05-Mar-1990", age, "10.50", "Y"}, list.Items(1).SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(i) i.Text))
         Assert.Equal({"Ann Lee", "Bob Smith"}, Names())
         [Call](list, "OnColumnClick", New ColumnClickEventArgs(8))
@@ -163,6 +163,20 @@ Public Class EmployeeTests
     End Sub
 
     <Fact>
+    Public Sub AddToRosterKeepsAFractionalRateUnderADecimalComma()
+        Dim d As EmployeeDetail = OpenBob()
+        Query("INSERT INTO tblWeekNo (WeekStartDate) VALUES ('2026-12-06 00:00:00'); INSERT INTO tblRoster (EmployeeID, WeekNo, WeekDaySequence, RosterDate) VALUES (2, 1, 1, '2026-12-06 00:00:00')")
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Raise(d, "btnAddtoRoster_Click")
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+        Assert.Equal("7 10.5 14:30:00", String.Join(" ", Query("SELECT Count(*), Min(HourlyRate), Max(time(AvailableTime)) FROM tblRoster WHERE EmployeeID = 1").Rows(0).ItemArray))
+    End Sub
+
+    <Fact>
     Public Sub EmployeeLeaveAddsAndDeletesPeriodsThatLockRosterDays()
         Dim d As EmployeeDetail = OpenBob()
         Raise(d, "btnEmployeeLeave_Click")
@@ -236,6 +250,134 @@ Public Class EmployeeTests
         Raise(d, "btnAdd_Click")
         Assert.Equal("Bobby", Value("SELECT Name FROM tblEmployee WHERE EmployeeID = 1"))
         Assert.Equal({"There are no Rosters. Employee cannot be added to Roster"}, Messages)
+    End Sub
+
+    <Fact>
+    Public Sub TheListsShowAnAfternoonTimeOnTheTwentyFourHourClock()
+        Dim table As New DataTable
+        table.Columns.Add("Start", GetType(Date))
+        table.Rows.Add(#3/2/2026 2:30:15 PM#)
+        Dim host As Form = Open(New Form)
+        For Each list As Object In New Object() {New ucListView, New SRListView, New PamIRListView}
+            host.Controls.Add(list)
+            list.FillList(table, "", Nothing, Nothing, False, 2, 8)
+            Assert.Equal("02-Mar-2026 14:30:15", list.Items(0).Text)
+            list.FillList(table, "", Nothing, Nothing, False, 2, 9)
+            Assert.Equal("02-Mar-2026 14:30", list.Items(0).Text)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub SortingANumberColumnPutsATextCellInTextOrder()
+        Dim list As New ucListView With {.DataSourceType = ucListView.DataSourceTypes.Other, .ColumnDataTypes = {ListViewColumnSorter.ColTypes.ColTypeNum}}
+        Open(New Form).Controls.Add(list)
+        Dim table As New DataTable
+        table.Columns.Add("Hours")
+        For Each hours As String In {"10", "n/a", "9"}
+            table.Rows.Add(hours)
+        Next
+        list.FillList(table)
+        [Call](list, "OnColumnClick", New ColumnClickEventArgs(0))
+        Assert.Equal({"9", "10", "n/a"}, list.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+    End Sub
+
+    <Fact>
+    Public Sub ADateFilterTakesBetweenAndInCapitals()
+        Dim box As New DateTextBox With {.IsFilter = True}
+        box.Data = "BETWEEN 01-Jan-2005 AND 02-Jan-2005"
+        Assert.True(box.IsOk)
+    End Sub
+
+    <Fact>
+    Public Sub ABetweenFilterWithoutAndIsMarkedWrong()
+        Dim dates As New DateTextBox With {.IsFilter = True, .Data = "01-Jan-2005"}
+        Dim numbers As New NumberTextBox With {.IsFilter = True, .Data = "5"}
+        dates.Data = "between 01-Jan-2005"
+        numbers.Data = "between 5"
+        Assert.False(dates.IsOk Or numbers.IsOk)
+        Assert.NotEqual("", dates.Message)
+        Assert.NotEqual("", numbers.Message)
+    End Sub
+
+    <Fact>
+    Public Sub ACheckBoxChangeThatItsHandlerRefusesKeepsTheFocus()
+        Dim box As New SRCheckbox
+        AddHandler box.Validatedata, Sub(sender As Object, e As SREventArgs)
+                                         e.Message = "Not allowed"
+                                         e.Cancel = True
+                                     End Sub
+        box.Checked = True
+        Dim leaving As New ComponentModel.CancelEventArgs
+        [Call](box, "OnValidating", leaving)
+        Assert.True(leaving.Cancel)
+    End Sub
+
+    <Fact>
+    Public Sub ClearingABoundBoxEmptiesOnlyTheRowItShows()
+        Dim ds As New DataSet
+        Dim table As DataTable = ds.Tables.Add("Table")
+        table.Columns.Add("Name")
+        table.Rows.Add("Ann")
+        table.Rows.Add("Bob")
+        Dim host As Form = Open(New Form)
+        Dim box As New SRTextBox With {.FieldName = "Name"}
+        host.Controls.Add(box)
+        Utils.BindControls(host, ds)
+        host.BindingContext(ds, "Table").Position = 1
+        [Call](box, "txtData_Enter", box.TextBox, EventArgs.Empty)
+        box.TextBox.Text = ""
+        [Call](box, "OnValidateData", box.TextBox, New ComponentModel.CancelEventArgs)
+        Assert.Equal(Of Object)("Ann", table.Rows(0)("Name"))
+        Assert.True(IsDBNull(table.Rows(1)("Name")))
+    End Sub
+
+    <Fact>
+    Public Sub AComboOnTheSearchFormItselfFiltersByItsKey()
+        Dim types As New DataTable
+        types.Columns.Add("RosterTypeID", GetType(Integer))
+        types.Columns.Add("RosterType")
+        types.Rows.Add(1, "Retail")
+        types.Rows.Add(2, "Kitchen")
+        Dim host As Form = Open(New Form)
+        Dim combo As New ComboBox With {.Tag = "tblRosterType"}
+        host.Controls.Add(combo)
+        combo.DataSource = types
+        combo.ValueMember = "RosterTypeID"
+        combo.DisplayMember = "RosterType"
+        combo.SelectedIndex = 1
+        Assert.Equal("[tblRosterType].[RosterTypeID] = 2", New Filter(host).GetFilter(False).Trim())
+    End Sub
+
+    <Fact>
+    Public Sub CloseWithOkKeepsTheFormWhenTheChangesCannotBeSaved()
+        Dim d As EmployeeDetail = OpenBob()
+        d.txtName.Text = ""
+        Answer("OK")
+        Raise(d, "btnClose_Click")
+        d.txtName.Text = "Zed" : d.txtDateofBirth.Text = "31-Feb-1990"
+        Answer("OK")
+        Raise(d, "btnClose_Click")
+        Assert.False(d.IsDisposed)
+        Assert.True(Seen("not entered a Name") And Seen("Incorrect Date in '"))
+        Assert.Equal("Bob Smith", Value("SELECT Name FROM tblEmployee WHERE EmployeeID = 1"))
+    End Sub
+
+    <Fact>
+    Public Sub AFilteredPrintNamesItsColumnsAsTheUnfilteredOne()
+        File.Delete(Printer)
+        Dim s As Search = OpenSearch()
+        Filtered(s.radRosterType, s.cboRosterType, 1)
+        Raise(s, "btnPrint_Click")
+        Assert.Contains("Roster Type" & vbTab & "Employment Group" & vbTab & "Employment Category" & vbTab & "Status", File.ReadAllText(Printer))
+        Assert.Contains(vbTab & "Bob Smith" & vbTab, File.ReadAllText(Printer))
+    End Sub
+
+    <Fact>
+    Public Sub AddToRosterWithoutAWeekInsertsNothing()
+        Dim d As EmployeeDetail = OpenBob()
+        Query("INSERT INTO tblRoster (EmployeeID, WeekNo, WeekDaySequence, RosterDate) VALUES (2, 0, 1, '2026-12-06 00:00:00')")
+        Raise(d, "btnAddtoRoster_Click")
+        Assert.Equal(1L, Value("SELECT COUNT(*) FROM tblRoster"))
     End Sub
 
     Public Sub Close() Implements IDisposable.Dispose

@@ -180,6 +180,13 @@ Public Class ReportsTests
     End Sub
 
     <Fact>
+    Public Sub TheFirstPeriodCostingPaysThePeriodRateTimesTheHourlyRateOnTheRosterDay()
+        EnterRosters()
+        ' Ann's Tuesday 18:00-22:00 inside the 18:00-23:00 period: 4 hours x 1.5 x 20.00.
+        Assert.Equal(120D, Math.Round(REUtils.savefnCalcCost(1, 1, #12/30/1899 6:00:00 PM#, #12/30/1899 10:00:00 PM#, #3/3/2026#, OpenConnection()), 2))
+    End Sub
+
+    <Fact>
     Public Sub ShiftsAndBreaksRunningToMidnightAddEveryPenaltyPeriod()
         EnterRosters()
         Query("INSERT INTO tblPenaltyPeriod (PenaltyPeriodStart, PenaltyPeriodEnd, PenaltyPeriodRate, RosterTypeID, DayofWeek) VALUES " &

@@ -204,6 +204,31 @@ Public Class RosterTests
     End Sub
 
     <Fact>
+    Public Sub FromLatestAddsNoWeekWhenTheLatestWeekHasNoRoster()
+        Query("UPDATE tblEmployee SET CurrentEmployee = 0")
+        Dim form As Roster = OpenRoster()
+        Raise(form, "btnRosterFromLastWeek_Click")
+        Raise(form, "btnRosterFromLastWeek_Click")
+        Assert.Equal(1, Read("SELECT * FROM tblWeekNo").Rows.Count)
+        Assert.Equal(1, Roster.intCurrentWeekNo)
+    End Sub
+
+    <Fact>
+    Public Sub NewRosterAndFromLatestKeepAFractionalRateUnderADecimalComma()
+        Query("UPDATE tblEmployee SET HourlyRate = 20.5 WHERE EmployeeID = 1")
+        Dim form As Roster = OpenRoster()
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Raise(form, "btnNewRoster_Click")
+            Raise(form, "btnRosterFromLastWeek_Click")
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+        Assert.Equal({"21 20.5", "21 20.5"}, {"2", "3"}.Select(Function(n) String.Join(" ", Read("SELECT Count(*), Min(HourlyRate) FROM tblRoster WHERE WeekNo = " & n).Rows(0).ItemArray.Select(Function(v) CStr(v)))))
+    End Sub
+
+    <Fact>
     Public Sub ANewWeeksAccrualMonthIsListedUnderItsOwnName()
         Query("UPDATE tblWorkplace SET RosterCommencementDate = '2026-05-18 00:00:00'")
         Raise(OpenRoster(), "btnNewRoster_Click")
@@ -251,6 +276,22 @@ Public Class RosterTests
         Assert.Equal({" ", "-", "-", " "}, {slots(0)("83"), slots(0)("90"), slots(0)("123"), slots(0)("130")})
         Assert.Equal(" ", slots(1)("90"))
         coverage.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ACoverageGridPaintsAnEmptyCell()
+        Dim table As New DataTable("Table")
+        table.Columns.Add("00")
+        table.Rows.Add("-")
+        table.Rows.Add(DBNull.Value)
+        Dim grid As New DataGrid With {.Width = 200, .Height = 100, .DataSource = table.DefaultView}
+        Open(New Form).Controls.Add(grid)
+        Dim style As New DataGridTableStyle With {.MappingName = "Table"}
+        style.GridColumnStyles.Add(New ColoredTextBoxColumn With {.MappingName = "00"})
+        grid.TableStyles.Add(style)
+        Using picture As New Bitmap(200, 100)
+            grid.DrawToBitmap(picture, New Rectangle(0, 0, 200, 100))
+        End Using
     End Sub
 
     <Fact>

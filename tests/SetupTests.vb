@@ -523,4 +523,24 @@ Public Class SetupTests
         Assert.Equal("Please select the Roster Type.", Messages.Last())
         Assert.Equal("Night 2 3", Read(setup, "SELECT PenaltyPeriodName, RosterTypeID, DayofWeek FROM tblPenaltyPeriod"))
     End Sub
+
+    <Fact>
+    Public Sub AnHourDigitRetypedInACompleteTimeGetsNoSecondColon()
+        Dim setup As Admin = OpenSetup()
+        setup.txtNewStartTime.Text = "09:30"
+        setup.txtNewStartTime.Select(1, 1)
+        setup.txtNewStartTime.SelectedText = "8"
+        Assert.Equal("08:30", setup.txtNewStartTime.Text)
+    End Sub
+
+    <Fact>
+    Public Sub ABadAmountOnATabPageIsNamedBeforeTheSaveAndStillAskedForAtClose()
+        Dim setup As Admin = OpenSetup()
+        FillWorkplace(setup)
+        setup.txtWeeklySalesEstimate.Text = "lots"
+        Raise(setup, "btnUpdate_Click")
+        Assert.Equal({"Incorrect Value in 'Weekly Sales Estimate'"}, Messages)
+        Raise(setup, "btnClose_Click")
+        Assert.True(Seen("You have made changes."))
+    End Sub
 End Class
