@@ -23,6 +23,7 @@ Public Class DataLayerTests
         Assert.True(REUtils.fnIsPublic(#12/25/2026#, OpenConnection()))
         Assert.False(REUtils.fnIsPublic(#12/26/2026#, OpenConnection()))
     End Sub
+
     <Fact>
     Public Sub AFailedStatementReportsItsFailure()
         Assert.Equal(0, DBUtils.RunOLESQL(OpenConnection(), "UPDATE tblWorkplace SET Name = 'Shop'"))
@@ -30,14 +31,15 @@ Public Class DataLayerTests
     End Sub
 
     <Fact>
-    Public Sub AnInsertTakesAComboOnTheFormAndADecimalOnATabPage()
+    Public Sub AnInsertTakesAComboOnTheFormADecimalOnATabPageAndTheAmount()
         Dim form As New Form
         Dim tabs As New TabControl, page As New TabPage
         tabs.Controls.Add(page)
         page.Controls.Add(New TextBox With {.Tag = "Rate;Rate;decimal", .Text = "1.5"})
         form.Controls.Add(tabs)
         form.Controls.Add(New ComboBox With {.Tag = "State;State;text", .Text = "VIC"})
-        Assert.Equal("INSERT INTO tblT([Rate],[State]) SELECT 1.5, 'VIC' ", Utils.FormatInsertStmt("tblT", form))
+        form.Controls.Add(New TextBox With {.Tag = "Pay;Pay;money", .Text = "12.5"})
+        Assert.Equal("INSERT INTO tblT([Rate],[State],[Pay]) SELECT 1.5, 'VIC', 12.50 ", Utils.FormatInsertStmt("tblT", form))
         Assert.Empty(Messages)
     End Sub
 
@@ -53,13 +55,6 @@ Public Class DataLayerTests
         form.Controls.Add(group)
         Utils.BindControls(form, ds, 1)
         Assert.True(box.Checked)
-    End Sub
-
-    <Fact>
-    Public Sub AnInsertKeepsTheAmount()
-        Dim form As New Form
-        form.Controls.Add(New TextBox With {.Tag = "Rate;Rate;money", .Text = "12.5"})
-        Assert.Equal("INSERT INTO tblT([Rate]) SELECT 12.50 ", Utils.FormatInsertStmt("tblT", form))
     End Sub
 
     <Fact>
