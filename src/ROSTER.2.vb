@@ -1,6 +1,0 @@
-Option Strict Off
-Option Explicit On
-Imports VB = Microsoft.VisualBasic
-Partial Public Class Roster
-	Inherits System.Windows.Forms.Form
-End Class
