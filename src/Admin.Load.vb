@@ -152,40 +152,30 @@ Partial Public Class Admin
 
                     ' "1" is accepted only as the first or second hour digit (caret 0 or 1).
                     Case 49
-                        Dim bln12Start_7to9 As Boolean
-                        bln12Start_7to9 = (CType(sender, TextBox).SelectionStart = 0 Or CType(sender, TextBox).SelectionStart = 1)
-                        If Not bln12Start_7to9 Then intKeyPressed = 0
+                        If Not (CType(sender, TextBox).SelectionStart = 0 Or CType(sender, TextBox).SelectionStart = 1) Then intKeyPressed = 0
                         Exit Select
 
                     ' "2" follows the same rule as "1": hour positions 0 and 1 only.
                     Case 50
-                        Dim bln24Start_7to9 As Boolean
-                        bln24Start_7to9 = (CType(sender, TextBox).SelectionStart = 0 Or CType(sender, TextBox).SelectionStart = 1)
-                        If Not bln24Start_7to9 Then intKeyPressed = 0
+                        If Not (CType(sender, TextBox).SelectionStart = 0 Or CType(sender, TextBox).SelectionStart = 1) Then intKeyPressed = 0
                         Exit Select
 
                     ' "3" is accepted as the second hour digit (caret 1) or the first minute digit
                     ' (caret 3).
                     Case 51
-                        Dim blnMinuteStart_0to5 As Boolean
-                        blnMinuteStart_0to5 = (CType(sender, TextBox).SelectionStart = 1 Or CType(sender, TextBox).SelectionStart = 3)
-                        If Not blnMinuteStart_0to5 Then intKeyPressed = 0
+                        If Not (CType(sender, TextBox).SelectionStart = 1 Or CType(sender, TextBox).SelectionStart = 3) Then intKeyPressed = 0
                         Exit Select
 
                     ' "4" to "9" are accepted only as the second hour digit. Together with the
                     ' cases above, caret 3 takes only "0" or "3" and caret 4 takes only "0". For
                     ' example, "07:30" can be typed but "07:45" cannot.
                     Case 52, 53, 54, 55, 56, 57
-                        Dim bln12Hour_4to9 As Boolean
-                        bln12Hour_4to9 = (CType(sender, TextBox).SelectionStart = 1)
-                        If Not bln12Hour_4to9 Then intKeyPressed = 0
+                        If Not (CType(sender, TextBox).SelectionStart = 1) Then intKeyPressed = 0
                         Exit Select
 
                     ' A typed colon is accepted only straight after the two hour digits.
                     Case 58 ' colon
-                        Dim _ColonAllowed As Boolean
-                        _ColonAllowed = (CType(sender, TextBox).SelectionStart = 2)
-                        If Not _ColonAllowed Then intKeyPressed = 0
+                        If Not (CType(sender, TextBox).SelectionStart = 2) Then intKeyPressed = 0
                         Exit Select
                     Case Else
 

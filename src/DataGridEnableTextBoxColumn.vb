@@ -99,11 +99,9 @@ Public Class DataGridEnableTextBoxColumn
       ByVal [readOnly] As Boolean, ByVal instantText As String, _
       ByVal cellIsVisible As Boolean)
 
-        Dim publicHoliday As Boolean
         Dim employeeLeave As Boolean
         Dim warning As Boolean
         Dim totalColumn As Boolean
-        Dim column As Integer
 
 
         Try

@@ -296,7 +296,6 @@ Partial Public Class EmployeeDetail
         Dim dtePassDate As Date
         Dim intRecord As Integer
         Dim intCount As Integer
-        Dim intEmployeeIDNo As Integer
         Dim intWeekNo As Integer
         Dim lngDayAdd As Integer
         Dim intWeekStartDay As Integer

@@ -236,33 +236,33 @@ Partial Public Class EmployeeDetail
             chkSunday.Checked = CBool(ds.Tables(0).Rows(0).Item("SundayAvailable"))
             ' ToString turns a null into an empty string, so a missing Before/After value leaves
             ' the combo text blank instead of throwing.
-            cboSunday.Text = CStr(ds.Tables(0).Rows(0).Item("SundayBeforeAfter").ToString)
+            cboSunday.Text = ds.Tables(0).Rows(0).Item("SundayBeforeAfter").ToString
             ' The value is late-bound and must be a date/time. A time of 7:05 shows as 07:05, and
             ' the date part is dropped.
             txtSunday.Text = Format(ds.Tables(0).Rows(0).Item("SundayTime").hour, "00") & ":" & Format(ds.Tables(0).Rows(0).Item("SundayTime").minute, "00")
 
             chkMonday.Checked = CBool(ds.Tables(0).Rows(0).Item("MondayAvailable"))
-            cboMonday.Text = CStr(ds.Tables(0).Rows(0).Item("MondayBeforeAfter").ToString)
+            cboMonday.Text = ds.Tables(0).Rows(0).Item("MondayBeforeAfter").ToString
             txtMonday.Text = Format(ds.Tables(0).Rows(0).Item("MondayTime").hour, "00") & ":" & Format(ds.Tables(0).Rows(0).Item("MondayTime").minute, "00")
 
             chkTuesday.Checked = CBool(ds.Tables(0).Rows(0).Item("TuesdayAvailable"))
-            cboTuesday.Text = CStr(ds.Tables(0).Rows(0).Item("TuesdayBeforeAfter").ToString)
+            cboTuesday.Text = ds.Tables(0).Rows(0).Item("TuesdayBeforeAfter").ToString
             txtTuesday.Text = Format(ds.Tables(0).Rows(0).Item("TuesdayTime").hour, "00") & ":" & Format(ds.Tables(0).Rows(0).Item("TuesdayTime").minute, "00")
 
             chkWednesday.Checked = CBool(ds.Tables(0).Rows(0).Item("WednesdayAvailable"))
-            cboWednesday.Text = CStr(ds.Tables(0).Rows(0).Item("WednesdayBeforeAfter").ToString)
+            cboWednesday.Text = ds.Tables(0).Rows(0).Item("WednesdayBeforeAfter").ToString
             txtWednesday.Text = Format(ds.Tables(0).Rows(0).Item("WednesdayTime").hour, "00") & ":" & Format(ds.Tables(0).Rows(0).Item("WednesdayTime").minute, "00")
 
             chkThursday.Checked = CBool(ds.Tables(0).Rows(0).Item("ThursdayAvailable"))
-            cboThursday.Text = CStr(ds.Tables(0).Rows(0).Item("ThursdayBeforeAfter").ToString)
+            cboThursday.Text = ds.Tables(0).Rows(0).Item("ThursdayBeforeAfter").ToString
             txtThursday.Text = Format(ds.Tables(0).Rows(0).Item("ThursdayTime").hour, "00") & ":" & Format(ds.Tables(0).Rows(0).Item("ThursdayTime").minute, "00")
 
             chkFriday.Checked = CBool(ds.Tables(0).Rows(0).Item("FridayAvailable"))
-            cboFriday.Text = CStr(ds.Tables(0).Rows(0).Item("FridayBeforeAfter").ToString)
+            cboFriday.Text = ds.Tables(0).Rows(0).Item("FridayBeforeAfter").ToString
             txtFriday.Text = Format(ds.Tables(0).Rows(0).Item("FridayTime").hour, "00") & ":" & Format(ds.Tables(0).Rows(0).Item("FridayTime").minute, "00")
 
             chkSaturday.Checked = CBool(ds.Tables(0).Rows(0).Item("SaturdayAvailable"))
-            cboSaturday.Text = CStr(ds.Tables(0).Rows(0).Item("SaturdayBeforeAfter").ToString)
+            cboSaturday.Text = ds.Tables(0).Rows(0).Item("SaturdayBeforeAfter").ToString
             txtSaturday.Text = Format(ds.Tables(0).Rows(0).Item("SaturdayTime").hour, "00") & ":" & Format(ds.Tables(0).Rows(0).Item("SaturdayTime").minute, "00")
 
             chkCurrentEmployee.Checked = CBool(ds.Tables(0).Rows(0).Item("CurrentEmployee"))
@@ -289,7 +289,6 @@ Partial Public Class EmployeeDetail
         Dim strSQL As String
         Dim ds1 As New DataSet
         Dim ds2 As New DataSet
-        Dim ds3 As New DataSet
 
         Try
 

@@ -200,8 +200,7 @@ Partial Public Class EmployeeDetail
     ''' appended and the caret moves past it. For example, "09" becomes "09:" with the caret at 3.
     ''' </summary>
     Private Sub TimeTextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim iPosition As Integer = CType(sender, TextBox).SelectionStart
-        If iPosition = 2 And InStr(CType(sender, TextBox).Text, ":") = 0 Then
+        If CType(sender, TextBox).SelectionStart = 2 And InStr(CType(sender, TextBox).Text, ":") = 0 Then
             CType(sender, TextBox).Text = CType(sender, TextBox).Text & ":"
             CType(sender, TextBox).SelectionStart = 3
         End If

@@ -38,8 +38,6 @@ Public Class Reports
 
         'Create new instance of a Crystal Report
         Dim rptCrystal As New CrystalDecisions.CrystalReports.Engine.ReportDocument
-        'Create new instance of a DataSet
-        Dim dsTemp As New DataSet
 
         Try
 
@@ -577,12 +575,9 @@ Public Class Reports
     ''' </summary>
     Private Sub subGenWeeklyPPCosting(ByVal intWeekNo As Integer)
 
-        Dim dsRosters As New DataSet
-
         Try
 
-            Dim dsWeekRoster As DataSet = fnWeeklyRoster(intWeekNo)
-            Call subBuildPPTotals(dsWeekRoster)
+            Call subBuildPPTotals(fnWeeklyRoster(intWeekNo))
 
         Catch myerror As System.Exception
             MessageBox.Show("A System Exception has occurred in routine - subGenWeeklyPPCosting: " & myerror.Message, "Error Detected", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -893,8 +888,6 @@ Public Class Reports
 
         Dim strSQL As String
         Dim dlTotalCost, dlUniformAllowance, hourlyRate, dlTotalSuperCost, dlHoliday As Decimal
-        Dim dtResults As New DataSet
-        Dim dtRosterDatesTimes(2, 7) As Date
         Dim decCalcDayTime(2, 7) As Decimal
         Dim iCount, intCol, intRosterHldr, intWeekNoHldr, intDayTotalMins As Integer
 

@@ -41,12 +41,12 @@ Partial Public Class Roster
 
 
             'for doing a date[time] comparisons, date time must be in standard format else comparisons fail
-            If TimeValue(CDate(dtStartTime)) = "00:00" And TimeValue(CDate(dtFinishTime)) = "00:00" Then
+            If TimeValue(dtStartTime) = "00:00" And TimeValue(dtFinishTime) = "00:00" Then
                 ' 00:00 to 00:00 is an empty day and counts as zero minutes, not as a full
                 ' day.
                 intShiftDuration = 0
             Else
-                If TimeValue(CDate(dtFinishTime)) = "00:00" Then  'Changed > to = 20060525
+                If TimeValue(dtFinishTime) = "00:00" Then  'Changed > to = 20060525
                     'if the finish time is 0:00 then assume the next day,
                     dtFinishTime = TimeValue(DateAdd(DateInterval.Hour, 23, TimeValue(dtFinishTime)))
                     dtFinishTime = TimeValue(DateAdd(DateInterval.Minute, 59, TimeValue(dtFinishTime)))
@@ -87,7 +87,7 @@ Partial Public Class Roster
         '20060525 Fix for the problem of FriEnd shifts
         Try
             'This is the Fri Fix**************************************************************************************************
-            If TimeValue(CDate(dtFinishTime)) = "00:00" Then  'Change in operator from > to = 20060525
+            If TimeValue(dtFinishTime) = "00:00" Then  'Change in operator from > to = 20060525
                 'if the finish time is 0:00 then assume the next day,
                 dtFinishTime = TimeValue(DateAdd(DateInterval.Hour, 23, TimeValue(dtFinishTime)))
                 ' This is the same 23:59 plus one minute rule as fnCalcTime, so time and cost
@@ -482,16 +482,13 @@ Partial Public Class Roster
     ''' currency.
     ''' </summary>
     Protected Sub subMoneyToString(ByVal sender As Object, ByVal e As ConvertEventArgs)
-        Dim decMoney As Decimal = CType(e.Value, Decimal)
-        e.Value = decMoney.ToString("c")
+        e.Value = CType(e.Value, Decimal).ToString("c")
     End Sub
     ''' <summary>
     ''' Same conversion as fnMinutesToHours, written as a binding Format handler.
     ''' </summary>
     Protected Sub subMinutesToHours(ByVal sender As Object, ByVal e As ConvertEventArgs)
-        Dim strHoursMinutes As String
-        strHoursMinutes = Format(Int(e.Value / 60), "#0") & "hr " & Format(e.Value Mod 60, "00") & "m"
-        e.Value = strHoursMinutes
+        e.Value = Format(Int(e.Value / 60), "#0") & "hr " & Format(e.Value Mod 60, "00") & "m"
     End Sub
 
     ''' <summary>
@@ -500,9 +497,7 @@ Partial Public Class Roster
     ''' </summary>
     Public Shared Function fnMinutesToHours(ByVal intMinutes As Integer) As String
         'Converts minutes into hours and minutes
-        Dim strHoursMinutes As String
-        strHoursMinutes = Format(Int(intMinutes / 60), "#0") & "hr " & Format(intMinutes Mod 60, "00") & "m"
-        Return strHoursMinutes
+        Return Format(Int(intMinutes / 60), "#0") & "hr " & Format(intMinutes Mod 60, "00") & "m"
     End Function
 
     Private Sub subResetTotals()

@@ -48,28 +48,20 @@ Partial Public Class Roster
 
         Dim i As Integer                   ' Row Pointer
         Dim j As Integer                   ' Row Pointer
-        Dim k As Integer                   ' Row Pointer
 
-        Dim intDayCounter As Integer       ' Holds the Day Being Incremented
         Dim intRosterType As Integer       ' Holds the current Roster Type
         Dim intTotalTime As Integer        ' Total Time for a Week
         Dim intCurrentWeekNoCopy As Integer ' Holds the current Week No
 
         Dim decTotalCost As Decimal        ' Holds the Total Cost for the Week
-        Dim decTotalHours As Decimal       ' Holds Total Hours for the Roster Category
         Dim decCurrentHourlyRate As Decimal     ' Holds the Actual Hourly Rate for the Current Employee
 
         Const N_MESSAGETITLE = "Error Detected"
 
         'Declare datasets
-        Dim ds As Object = New DataSet
         ' Row 0 holds minutes and row 1 holds cost; columns 0 to 6 are Day1 to Day7. Column 7 and
         ' row 2 are only ever reset, never written to the table.
         Dim dblTotals(2, 7) As Decimal
-
-        Dim strDay As Integer             ' Current Day being worked on
-
-        Dim dtEmployment(2, 7) As DateTime
 
         Try
 
@@ -473,7 +465,7 @@ decTotalCost & " )"
         '          : information. These values are held in a variant array
 
         Dim lngCost As Decimal
-        Dim intEmployeeID As Integer, intRow As Integer
+        Dim intRow As Integer
         Dim strPrevEmployeeID As Integer, intCurrentDay As Integer
         Dim intRosterTotalPeriod As Integer
 

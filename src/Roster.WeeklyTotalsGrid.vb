@@ -178,7 +178,6 @@ Partial Public Class Roster
                 'retrieve the actual data access string for the selected roster type
                 'change the current roster
                 'decision: could use a separate variable but simply overwrite for now
-                Dim strDataAccess As String = e.Node.Text
 
                 'set the current roster type and ID
                 strCurrentRosterType = e.Node.Text

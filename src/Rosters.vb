@@ -18,7 +18,6 @@ Partial Public Class Roster
     Private Sub btnPrintRoster_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrintRoster.Click
 
         Dim dsPrintDataSource As New DataSet
-        Dim dsRosterVis As DataSet = New DataSet
         Dim oleDbCom As OleDbCommand
         oleDbCom = New OleDbCommand
         Dim oleDbAdapt As OleDbDataAdapter = New OleDbDataAdapter
@@ -49,10 +48,8 @@ Partial Public Class Roster
 
             oleDbAdapt.Fill(dsPrintDataSource)
 
-            Dim rowCnt As Integer = dsPrintDataSource.Tables(0).Rows.Count
-
             ' With no rows the report is not built at all; the user is told and this form closes.
-            If rowCnt = 0 Then
+            If dsPrintDataSource.Tables(0).Rows.Count = 0 Then
                 MsgBox("No data returned !")
                 Me.Close()
             Else

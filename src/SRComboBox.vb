@@ -279,7 +279,7 @@
 
     Sub CopyToClipboard(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            Clipboard.SetDataObject(Me.Text.ToString)
+            Clipboard.SetDataObject(Me.Text)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try

@@ -246,8 +246,8 @@ Imports Microsoft.VisualBasic
         Dim ncol As DataColumnCollection
         ' Only a binding of the "Data" property to a DataSet qualifies; the checks short-circuit
         ' so no cast runs on a missing binding.
-        If Me.DataBindings.Count > 0 AndAlso Not CType(Me.DataBindings("Data"), Windows.Forms.Binding) Is Nothing AndAlso TypeOf CType(Me.DataBindings("Data"), Windows.Forms.Binding).DataSource Is DataSet Then
-            ncol = CType(CType(Me.DataBindings("Data"), Windows.Forms.Binding).DataSource, DataSet).Tables(Me.DataBindings("Data").BindingMemberInfo.BindingPath).Columns
+        If Me.DataBindings.Count > 0 AndAlso Not Me.DataBindings("Data") Is Nothing AndAlso TypeOf Me.DataBindings("Data").DataSource Is DataSet Then
+            ncol = CType(Me.DataBindings("Data").DataSource, DataSet).Tables(Me.DataBindings("Data").BindingMemberInfo.BindingPath).Columns
             Dim nfield As String = Me.DataBindings("Data").BindingMemberInfo.BindingField
             If ncol.Item(nfield).AllowDBNull AndAlso Me.DataBindings("Data").BindingManagerBase.Count > 0 Then
                 ' This writes to the row the binding stands on.

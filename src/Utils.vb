@@ -26,7 +26,6 @@ Public Class Utils
 
     Public Shared Function SwitchWindow(ByVal sWindowName As String)
         Dim hWnd As IntPtr = GetHandle(sWindowName)
-        Dim dwProcessId As IntPtr
 
         If (hWnd.Equals(IntPtr.Zero) = False) AndAlso _
         (hWnd.Equals(GetForegroundWindow) = False) Then
@@ -111,37 +110,28 @@ Public Class Utils
     Public Shared Function DirectoryExists(ByVal FileFullPath As String) As Boolean
 
         Dim di As System.IO.DirectoryInfo
-        Dim blnExists As Boolean
 
         di = New System.IO.DirectoryInfo(FileFullPath)
 
-        blnExists = di.Exists
-
-        DirectoryExists = blnExists
+        DirectoryExists = di.Exists
     End Function
 
     Public Shared Function FileExists(ByVal FileFullPath As String) As Boolean
 
         Dim fi As System.IO.FileInfo
-        Dim blnExists As Boolean
 
         fi = New System.IO.FileInfo(FileFullPath)
 
-        blnExists = fi.Exists
-
-        FileExists = blnExists
+        FileExists = fi.Exists
     End Function
 
     Public Shared Function FolderExists(ByVal FolderPath As String) As Boolean
 
         Dim d As System.IO.DirectoryInfo
-        Dim blnExists As Boolean
 
         d = New System.IO.DirectoryInfo(FolderPath)
 
-        blnExists = d.Exists
-
-        FolderExists = blnExists
+        FolderExists = d.Exists
     End Function
 
     Public Shared Function AnyDiff(ByVal drTable As DataTable) As Boolean
@@ -206,7 +196,7 @@ Public Class Utils
 
             For i = 0 To DS.Tables(0).Rows.Count - 1
 
-                If DBUtils.SCountSQLConn(cnn, CStr(strChildTable), _
+                If DBUtils.SCountSQLConn(cnn, strChildTable, _
                                     CStr(IIf(strKeyType = "Text", strChildTableForeignKeyName & " = '", strChildTableForeignKeyName & " = ") & _
                                     DS.Tables(0).Rows(i).Item(0) & _
                                     IIf(strKeyType = "Text", "'", "")), "") = 0 Then
@@ -486,7 +476,7 @@ Public Class Utils
         'NZ returns the value of, Value, if Value is not Null or zero length, or it returns ValueIfNull if Value is Null or zero length.
         
         If Value Is Nothing Then Return ValueIfNull
-        If CType(Value, Object) Is DBNull.Value Then Return ValueIfNull
+        If Value Is DBNull.Value Then Return ValueIfNull
         If Len(Value.ToString) = 0 Then Return ValueIfNull
         Return Value
 
@@ -534,7 +524,6 @@ Public Class Utils
     End Function
     Public Shared Function FormatUpdateStmt(ByVal sTable As String, ByVal frm As Form) As String
 
-        Dim idx As Control
         Dim tab As Control
         Dim pnl As Control
         Dim iIsOk As Control
@@ -711,7 +700,6 @@ Public Class Utils
 
     Public Shared Function FormatInsertStmt(ByVal sTable As String, ByVal frm As Form) As String
 
-        Dim idx As Control
         Dim tab As Control
         Dim pnl As Control
         Dim iIsOk As Control
@@ -917,7 +905,7 @@ Public Class Utils
                                     If TypeOf grp Is TextBox Or _
                                         TypeOf grp Is ComboBox Or _
                                         TypeOf grp Is DateTimePicker Then
-                                        If DissembleTag(grp.Tag, 0) = CStr(dDS.Tables(0).Columns(iCounter).ColumnName) Then
+                                        If DissembleTag(grp.Tag, 0) = dDS.Tables(0).Columns(iCounter).ColumnName Then
                                             strFieldType = LCase(DissembleTag(grp.Tag, 2))
                                             If strFieldType = "date" Then
                                                 If IsDBNull(dDS.Tables(0).Rows(0).Item(iCounter)) Then
@@ -940,7 +928,7 @@ Public Class Utils
                                     ElseIf TypeOf grp Is GroupBox Then
                                         For Each iIsOk In grp.Controls
                                             If TypeOf iIsOk Is TextBox Or TypeOf iIsOk Is ComboBox Then
-                                                If DissembleTag(iIsOk.Tag, 0) = CStr(dDS.Tables(0).Columns(iCounter).ColumnName) Then
+                                                If DissembleTag(iIsOk.Tag, 0) = dDS.Tables(0).Columns(iCounter).ColumnName Then
                                                     strFieldType = LCase(DissembleTag(iIsOk.Tag, 2))
                                                     If strFieldType = "date" Then
                                                         iIsOk.Text = Format(CDate(dDS.Tables(0).Rows(0).Item(iCounter).ToString), "dd-MMM-yyyy")
@@ -961,7 +949,7 @@ Public Class Utils
                     ElseIf TypeOf tab Is GroupBox Then
                         For Each iIsOk In tab.Controls
                             If TypeOf iIsOk Is TextBox Or TypeOf iIsOk Is ComboBox Then
-                                If DissembleTag(iIsOk.Tag, 0) = CStr(dDS.Tables(0).Columns(iCounter).ColumnName) Then
+                                If DissembleTag(iIsOk.Tag, 0) = dDS.Tables(0).Columns(iCounter).ColumnName Then
                                     strFieldType = LCase(DissembleTag(iIsOk.Tag, 2))
                                     If strFieldType = "date" Then
                                         iIsOk.Text = Format(CDate(dDS.Tables(0).Rows(0).Item(iCounter).ToString), "dd-MMM-yyyy")
@@ -976,7 +964,7 @@ Public Class Utils
                                     End If
                                 End If
                             ElseIf TypeOf iIsOk Is CheckBox Then
-                                If DissembleTag(iIsOk.Tag, 0) = CStr(dDS.Tables(0).Columns(iCounter).ColumnName) Then
+                                If DissembleTag(iIsOk.Tag, 0) = dDS.Tables(0).Columns(iCounter).ColumnName Then
                                     CType(iIsOk, CheckBox).Checked = CBool(dDS.Tables(0).Rows(0).Item(iCounter))
                                 End If
                             ElseIf TypeOf iIsOk Is GroupBox Then
@@ -986,7 +974,7 @@ Public Class Utils
                             End If
                         Next iIsOk
                     ElseIf TypeOf tab Is TextBox Or TypeOf tab Is ComboBox Then
-                        If DissembleTag(tab.Tag, 0) = CStr(dDS.Tables(0).Columns(iCounter).ColumnName) Then
+                        If DissembleTag(tab.Tag, 0) = dDS.Tables(0).Columns(iCounter).ColumnName Then
                             strFieldType = LCase(DissembleTag(tab.Tag, 2))
                             If strFieldType = "date" Then
                                 tab.Text = Format(CDate(dDS.Tables(0).Rows(0).Item(iCounter).ToString), "dd-MMM-yyyy")
@@ -1014,7 +1002,6 @@ Public Class Utils
 
         Dim idx As Control
         Dim iIsOk As Control
-        Dim grp As Control
 
         Dim strFieldType As String
 

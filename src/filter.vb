@@ -270,7 +270,7 @@ Public Class Filter
             End If
             For ControlCount = 0 To Critlist.GetUpperBound(0)
                 If Critlist(ControlCount) <> "" Then
-                    SelectString = SelectString & " AND " & CType(Critlist(ControlCount), String)
+                    SelectString = SelectString & " AND " & Critlist(ControlCount)
                 End If
                 ' Only a slot that held a criterion before and now differs triggers a new query. A
                 ' newly filled slot does not do so by itself.

@@ -352,7 +352,6 @@ Partial Public Class Admin
         '****************************************************************************************
         Dim sCMD As String
         Dim oCMD As New System.Data.OleDb.OleDbCommand
-        Dim oDA As New System.Data.OleDb.OleDbDataAdapter
         Dim trnInitialise As System.Data.OleDb.OleDbTransaction
         Try
 
@@ -485,7 +484,6 @@ Partial Public Class Admin
         '****************************************************************************************
         Dim sCMD As String
         Dim oCMD As New System.Data.OleDb.OleDbCommand
-        Dim oDA As New System.Data.OleDb.OleDbDataAdapter
         Dim trnDeleteRosters As System.Data.OleDb.OleDbTransaction
         Try
 

@@ -36,7 +36,6 @@ Public Class ucListView
     ''' totalled. SumVals is ByRef and is replaced with one total per entry in ColsToSum.
     ''' </summary>
     Public Sub FillList(ByVal Dt As DataTable, Optional ByVal DataTableFilter As String = "", Optional ByVal ColsToSum() As Integer = Nothing, Optional ByRef SumVals() As Double = Nothing, Optional ByVal FixCols As Boolean = False, Optional ByVal DecPlaces As Integer = 2, Optional ByVal DateFormat As Integer = 0)
-        Dim i As Integer
         Dim lvs As ListViewColumnSorter
         Dim drv As DataRowView
         Dim dv As DataView
@@ -44,9 +43,7 @@ Public Class ucListView
         Dim idx, ColIdx As Integer
         Dim SRow As String()
         Dim ColHead As ColumnHeader
-        Dim j, iColCount As Integer
-        Dim v As Double
-        Dim thisval As DateTime
+        Dim iColCount As Integer
         Try
             Me.FindForm.Cursor = Cursors.WaitCursor
             Me.BeginUpdate()
