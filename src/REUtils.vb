@@ -220,7 +220,7 @@ Module REUtils
         Catch ex As Exception
             ' Errors are shown, not rethrown. The caller gets whatever value was set before the
             ' failure, or 0 if none was set.
-            MsgBox("Roster - calc cost : " & ex.Message, 16)
+            MsgBox("Roster - calc cost : " & ex.Message, MsgBoxStyle.Critical)
         End Try
 
     End Function
@@ -780,7 +780,7 @@ Module REUtils
 
 
         Catch ex As Exception
-            MsgBox("Roster - calc cost : " & ex.Message, 16)
+            MsgBox("Roster - calc cost : " & ex.Message, MsgBoxStyle.Critical)
         End Try
 
     End Function
@@ -1173,7 +1173,7 @@ Module REUtils
             End If
 
         Catch ex As Exception
-            MsgBox("Roster - calc cost : " & ex.Message, 16)
+            MsgBox("Roster - calc cost : " & ex.Message, MsgBoxStyle.Critical)
         End Try
 
     End Function
@@ -1240,7 +1240,7 @@ Module REUtils
 
         Catch ex As Exception
             ' After an error the result stays 0.
-            MsgBox("fnTotalMinutes : " & ex.Message, 16)
+            MsgBox("fnTotalMinutes : " & ex.Message, MsgBoxStyle.Critical)
         End Try
     End Function
 
@@ -1317,7 +1317,7 @@ Module REUtils
 
 
         Catch ex As Exception
-            MsgBox("Roster - calc time : " & ex.Message, 16)
+            MsgBox("Roster - calc time : " & ex.Message, MsgBoxStyle.Critical)
         End Try
 
     End Function
@@ -1576,7 +1576,7 @@ Module REUtils
         ' State 0 is ConnectionState.Closed. This is the only function here that opens the
         ' connection, and it leaves it open afterwards. The other reader functions expect an open
         ' connection.
-        If oledbCMD.Connection.State = 0 Then
+        If oledbCMD.Connection.State = ConnectionState.Closed Then
             oledbCMD.Connection.Open()
         End If
         oledbDR = oledbCMD.ExecuteReader

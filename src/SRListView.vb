@@ -167,9 +167,9 @@ Public Class SRListView
 
             Me.ListViewItemSorter = OldSorter
 
-            ' Order 0 is SortOrder.None. A re-sort happens only if the user has sorted before, and
+            ' A re-sort happens only if the user has sorted before, and
             ' the column type is worked out again because the table may have changed.
-            If OldSorter.Order <> 0 Then
+            If OldSorter.Order <> SortOrder.None Then
                 Call SetColumnType()
                 Me.Sort()
             End If

@@ -118,7 +118,7 @@ Public Class Search
             ds = Nothing
 
         Catch ex As System.Exception
-            MsgBox("A System Exception has occurred in routine - FilterForm: " & ex.Message, 16, "Error Detected")
+            MsgBox("A System Exception has occurred in routine - FilterForm: " & ex.Message, MsgBoxStyle.Critical, "Error Detected")
         End Try
     End Sub
 
@@ -152,7 +152,7 @@ Public Class Search
             EmployeeDetailsForm.Top = CInt((Me.MdiParent.Height - EmployeeDetailsForm.Height) / 2)
 
         Catch ex As System.Exception
-            MsgBox("A System Exception has occurred in routine - OpenEmployeeDetailsForm: " & ex.Message, 16, "Error Detected")
+            MsgBox("A System Exception has occurred in routine - OpenEmployeeDetailsForm: " & ex.Message, MsgBoxStyle.Critical, "Error Detected")
         End Try
 
     End Function
@@ -190,7 +190,7 @@ Public Class Search
 
             Return strSQL
         Catch ex As System.Exception
-            MsgBox("A System Exception has occurred in routine - fnCreateCriteria: " & ex.Message, 16, "Error Detected")
+            MsgBox("A System Exception has occurred in routine - fnCreateCriteria: " & ex.Message, MsgBoxStyle.Critical, "Error Detected")
         End Try
     End Function
 
@@ -230,7 +230,7 @@ Public Class Search
             cboEmploymentCategory.ValueMember = "EmploymentCategoryID"
             cboEmploymentCategory.DisplayMember = "EmploymentCategory"
         Catch ex As System.Exception
-            MsgBox("A System Exception has occurred in routine - subFillCombos: " & ex.Message, 16, "Error Detected")
+            MsgBox("A System Exception has occurred in routine - subFillCombos: " & ex.Message, MsgBoxStyle.Critical, "Error Detected")
         End Try
 
     End Sub
@@ -399,8 +399,7 @@ Public Class Search
                 OpenEmployeeDetailsForm()
 
             Else
-                ' 48 shows the exclamation icon.
-                MsgBox("Please select an Employee from the list", 48, "No Employee Selected")
+                MsgBox("Please select an Employee from the list", MsgBoxStyle.Exclamation, "No Employee Selected")
             End If
         Catch ex As System.Exception
             MessageBox.Show("A System Exception has occurred in routine - btnEmployeeDetails_Click: " & ex.Message, "Error Detected", MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -489,7 +489,7 @@ Public Class Utils
     End Function
 
     Public Shared Function PissOffAllQuotes(ByVal sValue As String)
-        PissOffAllQuotes = Replace(sValue, Chr(34), "")
+        PissOffAllQuotes = Replace(sValue, ControlChars.Quote, "")
     End Function
 
 

@@ -16,7 +16,7 @@ Class ListViewColumnSorter : Implements IComparer
         ' Initialize the column to '0'
         ColumnToSort = 0
         ' Initialize the sort order to 'none'
-        OrderOfSort = 0
+        OrderOfSort = SortOrder.None
         ' Initialize the CaseInsensitiveComparer object
         ObjectCompare = New CaseInsensitiveComparer()
     End Sub
@@ -351,7 +351,7 @@ Public Class Filter
                 ' Example: " >= 5" is trimmed to ">= 5", Op becomes ">=", and Mid from position 3
                 ' gives "[F] >= 5".
                 ReturnString = FieldName & " " & Op & " " & NumericValue(Mid(Criteria, Len(Op) + 1))
-            ElseIf InStr(1, Criteria, "between", 1) Then
+            ElseIf InStr(1, Criteria, "between", vbTextCompare) Then
                 ReturnString = MakeBetween(FieldName, Criteria, DType)
             ElseIf Left(Criteria, 1) = "=" Then
                 ReturnString = FieldName & " = " & NumericValue(Mid(Criteria, 2))
