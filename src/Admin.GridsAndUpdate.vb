@@ -24,7 +24,7 @@ Partial Public Class Admin
     ''' </summary>
     Private Sub subFillEmploymentCategoriesdg()
 
-        Dim tsYear As DataGridTableStyle = New DataGridTableStyle
+        Dim tsStyle As DataGridTableStyle = New DataGridTableStyle
         Dim tcbEmploymentCategory As DataGridTextBoxColumn = New DataGridTextBoxColumn
         Dim tcbUnloadedRate As DataGridTextBoxColumn = New DataGridTextBoxColumn
         Dim tcbLoadedRate As DataGridTextBoxColumn = New DataGridTextBoxColumn
@@ -56,7 +56,7 @@ Partial Public Class Admin
                 ' that with an exception.
                 .TableStyles.Clear()
             End With
-            With tsYear
+            With tsStyle
                 ' This must match the bound table's name, or the style is not applied and the grid
                 ' falls back to default columns.
                 .MappingName = dvEmploymentCategories.Table.TableName
@@ -97,9 +97,9 @@ Partial Public Class Admin
                 .Alignment = HorizontalAlignment.Center
             End With
             ' The order of this array is the left-to-right column order in the grid.
-            tsYear.GridColumnStyles.AddRange(New DataGridColumnStyle() {tcbEmploymentCategory, tcbUnloadedRate, tcbLoadedRate, tcbOrder})
+            tsStyle.GridColumnStyles.AddRange(New DataGridColumnStyle() {tcbEmploymentCategory, tcbUnloadedRate, tcbLoadedRate, tcbOrder})
 
-            dgEmploymentCategories.TableStyles.Add(tsYear)
+            dgEmploymentCategories.TableStyles.Add(tsStyle)
 
         Catch excError As Exception
             MessageBox.Show("A System Exception has occurred in routine - subFillEmploymentCategoriesdg: " & excError.Message, "Error Detected", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -113,7 +113,7 @@ Partial Public Class Admin
     ''' </summary>
     Private Sub subFillEmploymentGroupsdg()
 
-        Dim tsYear As DataGridTableStyle = New DataGridTableStyle
+        Dim tsStyle As DataGridTableStyle = New DataGridTableStyle
         Dim tcbEmploymentGroup As DataGridTextBoxColumn = New DataGridTextBoxColumn
 
         Try
@@ -134,7 +134,7 @@ Partial Public Class Admin
                 .CaptionText = strCurrentRosterType
                 .TableStyles.Clear()
             End With
-            With tsYear
+            With tsStyle
                 .MappingName = dvEmploymentGroups.Table.TableName
                 .BackColor = Color.White
                 .ForeColor = Color.Black
@@ -150,9 +150,9 @@ Partial Public Class Admin
                 .Width = 180
                 .Alignment = HorizontalAlignment.Left
             End With
-            tsYear.GridColumnStyles.AddRange(New DataGridColumnStyle() {tcbEmploymentGroup})
+            tsStyle.GridColumnStyles.AddRange(New DataGridColumnStyle() {tcbEmploymentGroup})
 
-            dgEmploymentGroups.TableStyles.Add(tsYear)
+            dgEmploymentGroups.TableStyles.Add(tsStyle)
 
         Catch excError As Exception
             MessageBox.Show("A System Exception has occurred in routine - subFillEmploymentGroupsdg: " & excError.Message, "Error Detected", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -165,7 +165,7 @@ Partial Public Class Admin
     ''' </summary>
     Private Sub subFillPenaltyPeriodsdg()
 
-        Dim tsYear As DataGridTableStyle = New DataGridTableStyle
+        Dim tsStyle As DataGridTableStyle = New DataGridTableStyle
         Dim tcbName As DataGridTextBoxColumn = New DataGridTextBoxColumn
         Dim tcbDay As DataGridTextBoxColumn = New DataGridTextBoxColumn
         Dim tcbStart As DataGridTextBoxColumn = New DataGridTextBoxColumn
@@ -187,7 +187,7 @@ Partial Public Class Admin
                 .CaptionText = "Penalty Periods"
                 .TableStyles.Clear()
             End With
-            With tsYear
+            With tsStyle
                 .MappingName = dvPenaltyPeriods.Table.TableName
                 .BackColor = Color.White
                 .ForeColor = Color.Black
@@ -235,9 +235,9 @@ Partial Public Class Admin
                 .Width = 70
                 .Alignment = HorizontalAlignment.Center
             End With
-            tsYear.GridColumnStyles.AddRange(New DataGridColumnStyle() {tcbName, tcbDay, tcbStart, tcbEnd, tcbRate, tcbRosterType})
+            tsStyle.GridColumnStyles.AddRange(New DataGridColumnStyle() {tcbName, tcbDay, tcbStart, tcbEnd, tcbRate, tcbRosterType})
 
-            dgPenaltyPeriods.TableStyles.Add(tsYear)
+            dgPenaltyPeriods.TableStyles.Add(tsStyle)
         Catch excError As Exception
             MessageBox.Show("A System Exception has occurred in routine - subFillPenaltyPeriodsdg: " & excError.Message, "Error Detected", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -250,7 +250,7 @@ Partial Public Class Admin
     ''' </summary>
     Private Sub subFillShiftHoursdg()
 
-        Dim tsYear As DataGridTableStyle = New DataGridTableStyle
+        Dim tsStyle As DataGridTableStyle = New DataGridTableStyle
         Dim tcbShiftHours As DataGridTextBoxColumn = New DataGridTextBoxColumn
         Dim tcbBreakHoursThreshold As DataGridTextBoxColumn = New DataGridTextBoxColumn
         Dim tcbBreakSize As DataGridTextBoxColumn = New DataGridTextBoxColumn
@@ -269,7 +269,7 @@ Partial Public Class Admin
                 .CaptionText = "Shift Hours"
                 .TableStyles.Clear()
             End With
-            With tsYear
+            With tsStyle
                 .MappingName = dvShiftHours.Table.TableName
                 .BackColor = Color.White
                 .ForeColor = Color.Black
@@ -297,9 +297,9 @@ Partial Public Class Admin
                 .Width = 80
                 .Alignment = HorizontalAlignment.Center
             End With
-            tsYear.GridColumnStyles.AddRange(New DataGridColumnStyle() {tcbShiftHours, tcbBreakHoursThreshold, tcbBreakSize})
+            tsStyle.GridColumnStyles.AddRange(New DataGridColumnStyle() {tcbShiftHours, tcbBreakHoursThreshold, tcbBreakSize})
 
-            dgShiftHours.TableStyles.Add(tsYear)
+            dgShiftHours.TableStyles.Add(tsStyle)
         Catch excError As Exception
             MessageBox.Show("A System Exception has occurred in routine - subFillShiftHoursdg: " & excError.Message, "Error Detected", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -311,7 +311,7 @@ Partial Public Class Admin
     ''' </summary>
     Private Sub subFillPublicHolidaysdg()
 
-        Dim tsYear As DataGridTableStyle = New DataGridTableStyle
+        Dim tsStyle As DataGridTableStyle = New DataGridTableStyle
         Dim tcbHoliday As DataGridTextBoxColumn = New DataGridTextBoxColumn
         Dim tcbDate As DataGridDateTimePicker = New DataGridDateTimePicker()
 
@@ -329,7 +329,7 @@ Partial Public Class Admin
                 .CaptionText = "Public Holidays"
                 .TableStyles.Clear()
             End With
-            With tsYear
+            With tsStyle
                 .MappingName = dvPublicHolidays.Table.TableName
                 .BackColor = Color.White
                 .ForeColor = Color.Black
@@ -355,9 +355,9 @@ Partial Public Class Admin
                 .picker.Format = DateTimePickerFormat.Custom
                 .picker.CustomFormat = "dd MMM yyyy"
             End With
-            tsYear.GridColumnStyles.AddRange(New DataGridColumnStyle() {tcbHoliday, tcbDate})
+            tsStyle.GridColumnStyles.AddRange(New DataGridColumnStyle() {tcbHoliday, tcbDate})
 
-            dgPublicHolidays.TableStyles.Add(tsYear)
+            dgPublicHolidays.TableStyles.Add(tsStyle)
         Catch excError As Exception
             MessageBox.Show("A System Exception has occurred in routine - subFillPublicHolidaysdg: " & excError.Message, "Error Detected", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

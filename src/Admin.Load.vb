@@ -687,7 +687,7 @@ Partial Public Class Admin
     Private Sub subFillRosterTypedg()
         ' Declare data grid variables
         Dim tsStyle As New DataGridTableStyle
-        Dim colNumeric As New DataGridTextBoxColumn
+        Dim colRosterType As New DataGridTextBoxColumn
 
         Try
 
@@ -726,7 +726,7 @@ Partial Public Class Admin
             End With
 
             ' Add the column objects
-            With colNumeric
+            With colRosterType
                 .MappingName = "RosterType"
                 .HeaderText = "Name"
                 .Width = 180
@@ -734,7 +734,7 @@ Partial Public Class Admin
 
             ' Add the new table style to the datagrid
             tsStyle.GridColumnStyles.AddRange( _
-            New DataGridColumnStyle() {colNumeric})
+            New DataGridColumnStyle() {colRosterType})
 
             dgRosterTypes.TableStyles.Add(tsStyle)
 

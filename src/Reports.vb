@@ -662,7 +662,7 @@ Public Class Reports
         ' block of seven.
         Dim dtRosterDatesTimes(2, 7) As Date
         Dim intEmployeeID, intSuperWarn, intColIndex, iCount, intRosterTypeID, dayTotalMins As Integer
-        Dim strEmployeeName, dblRosterTotalTime, strRosterDate As String
+        Dim strEmployeeName, strRosterTotalTime, strRosterDate As String
         Dim dlSuperCost, dlUniformAllowance, dlHourlyRate, dlTotalWeeklyCost, dlHoliday As Decimal
 
         Try
@@ -720,7 +720,7 @@ Public Class Reports
                 If Not dsRoster.Tables(0).Rows(iCount).Item(2) = intEmployeeID Then
 
                     ' ** Employee has changed, insert employee roster in table and reset totals
-                    dblRosterTotalTime = Roster.fnMinutesToHours(dayTotalMins)
+                    strRosterTotalTime = Roster.fnMinutesToHours(dayTotalMins)
 
                     ' The outgoing employee's totals are still in dayTotalMins and
                     ' dlTotalWeeklyCost here. They are reset only after the INSERT.
@@ -757,7 +757,7 @@ Public Class Reports
                              Roster.fnFormatTime(dtRosterDatesTimes(0, 4)) & ", " & Roster.fnFormatTime(dtRosterDatesTimes(1, 4)) & ", " & _
                              Roster.fnFormatTime(dtRosterDatesTimes(0, 5)) & ", " & Roster.fnFormatTime(dtRosterDatesTimes(1, 5)) & ", " & _
                              Roster.fnFormatTime(dtRosterDatesTimes(0, 6)) & ", " & Roster.fnFormatTime(dtRosterDatesTimes(1, 6)) & ", " & _
-                             "'" & dblRosterTotalTime & "', " & dlTotalWeeklyCost + dlUniformAllowance + dlSuperCost & ", " & _
+                             "'" & strRosterTotalTime & "', " & dlTotalWeeklyCost + dlUniformAllowance + dlSuperCost & ", " & _
                              strRosterDate & ", " & dlUniformAllowance & ", " & dlSuperCost & ", " & _
                              intSuperWarn & ", " & dlHoliday & ")"
 
@@ -802,7 +802,7 @@ Public Class Reports
             Next iCount
 
             ' ** Insert remaining Employee Roster
-            dblRosterTotalTime = Roster.fnMinutesToHours(dayTotalMins)
+            strRosterTotalTime = Roster.fnMinutesToHours(dayTotalMins)
 
             ' The last employee is never reached by the change check, so it is written here after
             ' the loop. With a single employee this is the only INSERT.
@@ -827,7 +827,7 @@ Public Class Reports
                      Roster.fnFormatTime(dtRosterDatesTimes(0, 4)) & ", " & Roster.fnFormatTime(dtRosterDatesTimes(1, 4)) & ", " & _
                      Roster.fnFormatTime(dtRosterDatesTimes(0, 5)) & ", " & Roster.fnFormatTime(dtRosterDatesTimes(1, 5)) & ", " & _
                      Roster.fnFormatTime(dtRosterDatesTimes(0, 6)) & ", " & Roster.fnFormatTime(dtRosterDatesTimes(1, 6)) & ", " & _
-                     "'" & dblRosterTotalTime & "', " & dlTotalWeeklyCost + dlUniformAllowance + dlSuperCost & ", " & _
+                     "'" & strRosterTotalTime & "', " & dlTotalWeeklyCost + dlUniformAllowance + dlSuperCost & ", " & _
                      strRosterDate & ", " & dlUniformAllowance & ", " & dlSuperCost & ", " & _
                      intSuperWarn & ", " & dlHoliday & ")"
 

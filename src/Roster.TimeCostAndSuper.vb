@@ -108,11 +108,10 @@ Partial Public Class Roster
     End Function
 
     Private Sub dsRoster_ColumnChanged(ByVal sender As Object, ByVal e As System.Data.DataColumnChangeEventArgs)
-        Dim ds As New DataSet
         Try
             Dim dclAccruedCost As Decimal
             Dim dclAccruedTime As Integer
-            Dim intRosterTypeID As Integer
+            Dim intEmployeeID As Integer
             Dim intCurrentRow As Integer
             Dim dclSuperCost As Decimal
             Dim intWarningLevel As Integer
@@ -122,7 +121,7 @@ Partial Public Class Roster
 
             'Do not run the subroutine when the calculated columns change. Cell(19),Cell(20),Cell(23),Cell(24)
             If e.Column.Ordinal <> 19 And e.Column.Ordinal <> 20 And e.Column.Ordinal <> 23 And e.Column.Ordinal <> 24 Then
-                intRosterTypeID = CInt(dgRosterType(dgRosterType.CurrentRowIndex, 0))
+                intEmployeeID = CInt(dgRosterType(dgRosterType.CurrentRowIndex, 0))
                 intCurrentRow = dgRosterType.CurrentRowIndex
                 ' While a cell error is flagged the row keeps its previous totals and nothing
                 ' is recalculated.
@@ -135,11 +134,11 @@ Partial Public Class Roster
                         ' Day columns come in start and finish pairs at 5-6, 7-8 and so on up
                         ' to 17-18, seven days in all. intCount runs 0 to 6 and dates each day
                         ' from the week start in column 21.
-                        dclAccruedTime = dclAccruedTime + fnCalcTime(intRosterTypeID, e.Row(intDateCount), e.Row(intDateCount + 1))
-                        dclAccruedCost = dclAccruedCost + fnCalcCost(e.Row(2), intRosterTypeID, e.Row(intDateCount), e.Row(intDateCount + 1), DateAdd(DateInterval.Day, intCount, CDate(e.Row(21))), dclHourlyRate)
+                        dclAccruedTime = dclAccruedTime + fnCalcTime(intEmployeeID, e.Row(intDateCount), e.Row(intDateCount + 1))
+                        dclAccruedCost = dclAccruedCost + fnCalcCost(e.Row(2), intEmployeeID, e.Row(intDateCount), e.Row(intDateCount + 1), DateAdd(DateInterval.Day, intCount, CDate(e.Row(21))), dclHourlyRate)
                         intCount = intCount + 1
                     Next
-                    intWarningLevel = fnGetSuperWarningLevel(intRosterTypeID, dclAccruedTime, dclAccruedCost)
+                    intWarningLevel = fnGetSuperWarningLevel(intEmployeeID, dclAccruedTime, dclAccruedCost)
                     If intWarningLevel = 2 Then
                         ' Super is charged only at warning level 2, on this week's cost plus
                         ' column 22, and the rate is a percentage. Example: 400 + 100 at rate

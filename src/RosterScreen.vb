@@ -11,7 +11,7 @@ Partial Public Class Roster
         Dim decCostInPenaltyPeriod As Decimal
         Dim blnIsPublic As Boolean
         Dim blnEligibleForBreak As Boolean
-        Dim dclPeriodCount As Decimal
+        Dim dclBreakHoursThreshold As Decimal
         Dim decBreakSize As Decimal
         Dim dsEmployeeDetails As New DataSet
         Dim dsPenaltyPeriods As New DataSet
@@ -90,7 +90,7 @@ Partial Public Class Roster
             If dsBrkDetails.Tables(0).Rows.Count > 0 Then
                 ' Break settings are keyed by the employee's ShiftHours. With no matching row,
                 ' threshold and size stay 0, so no break is deducted.
-                dclPeriodCount = dsBrkDetails.Tables(0).Rows(0).Item("BreakHoursThreshold")
+                dclBreakHoursThreshold = dsBrkDetails.Tables(0).Rows(0).Item("BreakHoursThreshold")
                 decBreakSize = dsBrkDetails.Tables(0).Rows(0).Item("BreakSize")
             End If
 
@@ -228,7 +228,7 @@ Partial Public Class Roster
             fnCalcCost = decTotalHourlyRate
 
             ' now do break.
-            If decBreakSize = 0 Or (DateDiff(Minute, TimeValue(dtStartTime), TimeValue(dtFinishTime)) + 1440) Mod 1440 - (dclPeriodCount * 60) <= 0 Then
+            If decBreakSize = 0 Or (DateDiff(Minute, TimeValue(dtStartTime), TimeValue(dtFinishTime)) + 1440) Mod 1440 - (dclBreakHoursThreshold * 60) <= 0 Then
                 ' This exits when shift minutes minus threshold minutes is 0 or less. Example:
                 ' threshold 5 on 09:00-14:00 gives 300 - 300 = 0, so there is no break. A shift
                 ' ending at 00:00 counts its minutes to midnight, as the time columns do.
@@ -237,7 +237,7 @@ Partial Public Class Roster
 
             ' The break starts threshold hours after the shift start. Example: start 09:00 with
             ' threshold 5 gives 14:00.
-            dtTempStartTime = DateAdd(Minute, dclPeriodCount * 60, TimeValue(dtStartTime))
+            dtTempStartTime = DateAdd(Minute, dclBreakHoursThreshold * 60, TimeValue(dtStartTime))
             ' dtFinishTime is overwritten with the break end so the same rate logic below costs
             ' only the break window. Example: size 0.5 from 14:00 gives 14:30.
             dtFinishTime = DateAdd(Minute, decBreakSize * 60, dtTempStartTime)
