@@ -1,5 +1,5 @@
 Imports System.Data.OleDb
-Imports DataGridColumns
+Imports RustemSoft.DataGridColumns
 
 
 Partial Public Class Admin
