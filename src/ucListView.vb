@@ -274,7 +274,7 @@ Public Class ucListView
         End Set
     End Property
 
-    Private Sub SRListView_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Enter
+    Private Sub ucListView_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Enter
         If Me.Items.Count > 0 Then
             ' On entry the first row is selected when the list has rows and nothing is chosen.
             If Me.SelectedItems.Count = 0 Then
