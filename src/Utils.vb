@@ -551,7 +551,7 @@ Public Class Utils
                                         'Obviously we want to ignore controls if they don't have a tag 
                                         'Disabled controls are treated as primary keys for update statements
 
-                                        strFieldType = LCase(LCase(DissembleTag(grp.Tag, 2)))
+                                        strFieldType = LCase(DissembleTag(grp.Tag, 2))
                                         If strFieldType = "date" Then
                                             FormatUpdateStmt = FormatUpdateStmt & "[" & _
                                                                 Trim(DissembleTag(grp.Tag, 0)) & "] = " & _
@@ -582,7 +582,7 @@ Public Class Utils
                                             If (TypeOf iIsOk Is TextBox Or TypeOf iIsOk Is ComboBox) And iIsOk.Enabled And NZ(iIsOk.Tag, "") <> "" Then
 
                                                 'Obviously we want to ignore controls if they don't have a tag
-                                                strFieldType = LCase(LCase(DissembleTag(iIsOk.Tag, 2)))
+                                                strFieldType = LCase(DissembleTag(iIsOk.Tag, 2))
                                                 If strFieldType = "date" Then
                                                     FormatUpdateStmt = FormatUpdateStmt & "[" & _
                                                                         Trim(DissembleTag(iIsOk.Tag, 0)) & "] = " & _
@@ -620,7 +620,7 @@ Public Class Utils
                             If (TypeOf iIsOk Is TextBox Or TypeOf iIsOk Is ComboBox) And iIsOk.Enabled And NZ(iIsOk.Tag, "") <> "" Then
 
                                 'Obviously we want to ignore controls if they don't have a tag
-                                strFieldType = LCase(LCase(DissembleTag(iIsOk.Tag, 2)))
+                                strFieldType = LCase(DissembleTag(iIsOk.Tag, 2))
                                 If strFieldType = "date" Then
                                     FormatUpdateStmt = FormatUpdateStmt & "[" & _
                                                         Trim(DissembleTag(iIsOk.Tag, 0)) & "] = " & _
@@ -655,7 +655,7 @@ Public Class Utils
 
                     ElseIf (TypeOf tab Is TextBox Or TypeOf tab Is ComboBox) And tab.Enabled And NZ(tab.Tag, "") <> "" Then
                         'Obviously we want to ignore controls if they don't have a tag
-                        strFieldType = LCase(LCase(DissembleTag(tab.Tag, 2)))
+                        strFieldType = LCase(DissembleTag(tab.Tag, 2))
                         If strFieldType = "date" Then
                             FormatUpdateStmt = FormatUpdateStmt & "[" & _
                                                 Trim(DissembleTag(tab.Tag, 0)) & "] = " & _
